@@ -1,0 +1,55 @@
+Partial Class FormDienstplanVELLATEC
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents DGVDienst As DataGridView
+    Friend WithEvents MonthCalendar1 As MonthCalendar
+    Friend WithEvents ButtonAddDienst As Button
+    Friend WithEvents DGVZuSchreibendeDienste As DataGridView
+    Friend WithEvents Label1 As Label
+    Friend WithEvents ButtonCreateICS As Button
+    Friend WithEvents ButtonDelAllDienste As Button
+    Friend WithEvents ButtonOpenGoogle As Button
+    Friend WithEvents ToolTip1 As ToolTip
+    Friend WithEvents DGVPreView As DataGridView
+    Friend WithEvents Label2 As Label
+    Friend WithEvents Label3 As Label
+    Friend WithEvents LabelDienstVorschau As Label
+    Friend WithEvents ButtonReread As Button
+    Friend WithEvents LabelBereichSelect As Label
+    Friend WithEvents ButtonDelSelDienst As Button
+    Friend WithEvents ButtonExportToExcel As Button
+    Friend WithEvents ButtonExit As Button
+    Friend WithEvents DienstDienst As DataGridViewTextBoxColumn
+    Friend WithEvents DienstStart As DataGridViewTextBoxColumn
+    Friend WithEvents DienstEnde As DataGridViewTextBoxColumn
+    Friend WithEvents LabelDateSelect As Label
+    Friend WithEvents DGVMPAName As DataGridView
+    Friend WithEvents MAName As DataGridViewTextBoxColumn
+    Friend WithEvents PreviewTag As DataGridViewTextBoxColumn
+    Friend WithEvents PreviewDatum As DataGridViewTextBoxColumn
+    Friend WithEvents PreviewFrueh As DataGridViewTextBoxColumn
+    Friend WithEvents PreviewNormal As DataGridViewTextBoxColumn
+    Friend WithEvents PreviewSpaet As DataGridViewTextBoxColumn
+    Friend WithEvents PictureBoxSandUhr As PictureBox
+    Friend WithEvents TabControl1 As TabControl
+    Friend WithEvents TabPageDienst As TabPage
+    Friend WithEvents TabPageSetup As TabPage
+    Friend WithEvents Label4 As Label
+    Friend WithEvents DGVSetupDienst As DataGridView
+    Friend WithEvents Label5 As Label
+    Friend WithEvents DGVSetupMA As DataGridView
+    Friend WithEvents ButtonExitSetup As Button
+    Friend WithEvents ButtonSaveSetup As Button
+    Friend WithEvents ColorDialog1 As ColorDialog
+    Friend WithEvents ButtonResetDienst As Button
+    Friend WithEvents StatusStrip1 As StatusStrip
+    Friend WithEvents ToolStripStatusLabel1 As ToolStripStatusLabel
+    Friend WithEvents ButtonResetMA As Button
+    Friend WithEvents DGVSetupDiensteDienst As DataGridViewTextBoxColumn
+    Friend WithEvents DGVSetupDiensteStart As DataGridViewTextBoxColumn
+    Friend WithEvents DGVSetupDiensteEnde As DataGridViewTextBoxColumn
+    Friend WithEvents DGVSetupDiensteFarbe As DataGridViewTextBoxColumn
+    Friend WithEvents DGVSetupDiensteSpecial As DataGridViewCheckBoxColumn
+    Friend WithEvents RichTextBox1 As RichTextBox
+    Friend WithEvents ButtonResetGoogleLink As Button
+End Class

@@ -1,0 +1,31 @@
+Imports Google.Apis.Auth.OAuth2
+Imports Google.Apis.Calendar.v3
+Imports Google.Apis.Calendar.v3.Data
+Imports Google.Apis.Services
+Imports Google.Apis.Util.Store
+
+<Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
+Partial Public Class FormDienstplanVELLATEC
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' Holds Nothing until it is assigned, so every calendar call through it depends on that
+    ''' assignment happening first.
+    ''' </summary>
+    Dim service As CalendarService
+    ''' <summary>
+    ''' Same rule again: the paths and file names here are Object, not String, so string operations
+    ''' on them are only checked at run time.
+    ''' </summary>
+    Public Colours As Object
+    ''' <summary>
+    ''' Object as well, so anything read from it before assignment is Nothing.
+    ''' </summary>
+    Dim curLocale As Object
+
+    'Hinweis: Die folgende Prozedur ist für den Windows Form-Designer erforderlich.
+    'Das Bearbeiten ist mit dem Windows Form-Designer möglich.  
+    'Das Bearbeiten mit dem Code-Editor ist nicht möglich.
+    Private components As System.ComponentModel.IContainer
+
+End Class
