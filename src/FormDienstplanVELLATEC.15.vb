@@ -11,14 +11,6 @@ Imports Google.Apis
 Partial Public Class FormDienstplanVELLATEC
     Inherits System.Windows.Forms.Form
 
-    Public newDictGoogleCalID, _
-        EditMANameOld, newDictNameFileNames, newDictNameMailTo, newDictNameNotAvailable, _
-        newDictSpecialICAL, newDictPreviewFixeDiensteColumn, newDictSpecialDienste, _
-        newDictDiensteNamen, newDictDiensteColor, _
-        ChangeMATable, ChangeDiensteTable, ChangeGoogleLink, _
-        sAppPath, MAFile, DienstFile, GoogleFile, _
-        FoundGoogleEntries, FoundedGoogleEntries, Colours As Object
-
     Private Sub ButtonSaveSetup_Click(sender As Object, e As EventArgs) Handles ButtonSaveSetup.Click
         Dim WriteVariable As String = ""
         ' Errors from the backup copies are skipped silently. Err.Clear before each write means

@@ -39,7 +39,7 @@ Partial Public Class FormDienstplanVELLATEC
     ''' also accepted as separators. Example: "8.5" with ":" and ArrLen 3 gives "08:05:00", or
     ''' "080500" when AddSplitChar is False.
     ''' </summary>
-    Private Function CheckSetDateTime(InputStr As String, SplitChar As String, AddSplitChar As Boolean, ArrLen As Integer)
+    Private Function CheckSetDateTime(InputStr As String, SplitChar As String, Optional AddSplitChar As Boolean = False, Optional ArrLen As Integer = 3)
         Dim TheDateTime As Object = ""
 
         ' UBound is one less than the part count, so ArrLen is lowered to compare against it.

@@ -221,10 +221,10 @@ Partial Class FormDienstplanVELLATEC
         Me.DGVZuSchreibendeDienste.AllowDrop = True
         Me.DGVZuSchreibendeDienste.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
             Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.DGVZuSchreibendeDienste.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.AllCells
         Me.DGVZuSchreibendeDienste.AutoSizeRowsMode = System.Windows.Forms.DataGridViewAutoSizeRowsMode.AllCells
         Me.DGVZuSchreibendeDienste.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.DGVZuSchreibendeDienste.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.DiensteName, Me.DiensteDatum, Me.DiensteDienst, Me.DiensteStart, Me.DiensteEnde, Me.DiensteDatumEnde, Me.DiensteBemerkung})
+        Me.DGVZuSchreibendeDienste.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.AllCells
         Me.DGVZuSchreibendeDienste.Location = New System.Drawing.Point(12, 304)
         Me.DGVZuSchreibendeDienste.MultiSelect = False
         Me.DGVZuSchreibendeDienste.Name = "DGVZuSchreibendeDienste"
@@ -586,10 +586,10 @@ Partial Class FormDienstplanVELLATEC
         Me.DGVSetupDienst.AllowUserToResizeColumns = False
         Me.DGVSetupDienst.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
             Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.DGVSetupDienst.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.AllCells
         Me.DGVSetupDienst.ColumnHeadersBorderStyle = System.Windows.Forms.DataGridViewHeaderBorderStyle.None
         Me.DGVSetupDienst.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.DGVSetupDienst.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.DGVSetupDiensteDienst, Me.DGVSetupDiensteStart, Me.DGVSetupDiensteEnde, Me.DGVSetupDiensteFarbe, Me.DGVSetupDiensteSpecial})
+        Me.DGVSetupDienst.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.AllCells
         Me.DGVSetupDienst.Location = New System.Drawing.Point(6, 22)
         Me.DGVSetupDienst.MultiSelect = False
         Me.DGVSetupDienst.Name = "DGVSetupDienst"
@@ -638,10 +638,10 @@ Partial Class FormDienstplanVELLATEC
         Me.DGVPreView.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
             Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.DGVPreView.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.AllCells
         Me.DGVPreView.AutoSizeRowsMode = System.Windows.Forms.DataGridViewAutoSizeRowsMode.AllCells
         Me.DGVPreView.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.DGVPreView.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.PreviewTag, Me.PreviewDatum, Me.PreviewFrueh, Me.PreviewNormal, Me.PreviewSpaet})
+        Me.DGVPreView.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.AllCells
         Me.DGVPreView.EditMode = System.Windows.Forms.DataGridViewEditMode.EditProgrammatically
         Me.DGVPreView.Location = New System.Drawing.Point(606, 25)
         Me.DGVPreView.Name = "DGVPreView"
@@ -976,9 +976,9 @@ Partial Class FormDienstplanVELLATEC
         Me.DGVSetupMA.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
             Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.DGVSetupMA.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.AllCells
         Me.DGVSetupMA.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.DGVSetupMA.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.DGVColSetUpName, Me.DGVColSetUpMailTo, Me.DGVSetupMo, Me.DGVSetupDi, Me.DGVSetupMi, Me.DGVSetupDo, Me.DGVSetupFr, Me.DGVSetupUpNameFile, Me.DGVSetupUpNameFileSpecial, Me.Column2, Me.Column3, Me.Column11, Me.Column4, Me.Column5, Me.Column12, Me.Column6, Me.Column7, Me.Column8, Me.Column9})
+        Me.DGVSetupMA.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.AllCells
         DataGridViewCellStyle1.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleCenter
         DataGridViewCellStyle1.BackColor = System.Drawing.SystemColors.Window
         DataGridViewCellStyle1.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
