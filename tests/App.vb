@@ -1,0 +1,254 @@
+Imports System.Reflection
+Imports System.Threading
+Imports Dienstplan
+Imports Newtonsoft.Json.Linq
+
+''' <summary>
+''' Starts Dienstplan as its Main does, on a UI thread of its own, in a clean setup folder and with
+''' a fresh copy of the calendar stand-in's file. Each message box or dialog that opens is answered
+''' with the next answer given, and its text is kept in Shown.
+''' </summary>
+Public NotInheritable Class App
+    Implements IDisposable
+
+    Public Shared ReadOnly Home As String = Environment.GetFolderPath(Environment.SpecialFolder.Personal)
+    Public Shared ReadOnly SetupPath As String = Path.Combine(Home, "VELLATEC", "Setup")
+    Public Shared ReadOnly Top As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", ".."))
+    Public Shared ReadOnly TokenFile As String = Path.Combine(Home, ".local", "share", "google-filedatastore", "Calendar.VELLATEC.Sample", "Google.Apis.Auth.OAuth2.Responses.TokenResponse-user")
+    Public Shared ReadOnly CalendarFile As String = Path.GetFullPath("GoogleCalendar.json")
+    Public Shared ReadOnly TempFolder As String = Path.GetFullPath("C:/Temp")
+
+    Public Form As FormDienstplanVELLATEC
+    Public ReadOnly Shown As New List(Of String)
+    Private ReadOnly Answers As New Queue(Of Reply)
+    Private ReadOnly Ready As New ManualResetEventSlim()
+    Private ReadOnly UiThread As Thread
+
+    Private Class Reply
+        Public Result As DialogResult
+        Public Prepare As Action(Of Form)
+    End Class
+
+    ''' <summary>Clears what an earlier run left, then prepares the files that the start needs.</summary>
+    Public Shared Sub Clean(Optional signedIn As Boolean = True)
+        For Each Folder In {Path.Combine(Home, "VELLATEC"), TempFolder, Path.Combine(Home, ".mono", "registry")}
+            If Directory.Exists(Folder) Then Directory.Delete(Folder, True)
+        Next
+        File.Copy(Path.Combine(Top, "stubs", "GoogleCalendar.json"), CalendarFile, True)
+        Environment.SetEnvironmentVariable("DIENSTPLAN_GOOGLE_CALENDAR", CalendarFile)
+        Directory.CreateDirectory(Path.GetDirectoryName(TokenFile))
+        If signedIn Then File.Copy(Path.Combine(Top, "stubs", "GoogleToken.json"), TokenFile, True) Else File.Delete(TokenFile)
+    End Sub
+
+    ''' <summary>Starts the program in a clean state; the answers are for the dialogs of its start.</summary>
+    Public Shared Function Start(ParamArray answers As DialogResult()) As App
+        Clean()
+        Return New App(answers)
+    End Function
+
+    ''' <summary>Starts the program on what is there now (setup files, saved entries).</summary>
+    Public Sub New(ParamArray answers As DialogResult())
+        For Each Result In answers
+            Expect(Result)
+        Next
+        UiThread = New Thread(Sub()
+                                  Dim Timer As New Windows.Forms.Timer With {.Interval = 50}
+                                  AddHandler Timer.Tick, AddressOf OnTick
+                                  Timer.Start()
+                                  Global.Dienstplan.My.MyProject.Application.Run(New String() {})
+                                  Timer.Dispose()
+                              End Sub)
+        UiThread.SetApartmentState(ApartmentState.STA)
+        UiThread.Start()
+        If Not Ready.Wait(60000) Then Throw New TimeoutException("the main window did not open")
+    End Sub
+
+    ''' <summary>The next message box or dialog is answered with result, after prepare has run on it.</summary>
+    Public Sub Expect(result As DialogResult, Optional prepare As Action(Of Form) = Nothing)
+        SyncLock Answers
+            Answers.Enqueue(New Reply With {.Result = result, .Prepare = prepare})
+        End SyncLock
+    End Sub
+
+    ''' <summary>Runs the action on the UI thread, as a click of the user would.</summary>
+    Public Sub [Do](action As Action(Of FormDienstplanVELLATEC))
+        Form.Invoke(Sub() action(Form))
+    End Sub
+
+    Public Function [Get](Of T)(read As Func(Of FormDienstplanVELLATEC, T)) As T
+        Return CType(Form.Invoke(Function() read(Form)), T)
+    End Function
+
+    ''' <summary>Clicks the button as the user does: on its tab page, which is shown first.</summary>
+    Public Sub Click(find As Func(Of FormDienstplanVELLATEC, Button))
+        [Do](Sub(f)
+                 Dim Button = find(f)
+                 Dim Parent = Button.Parent
+                 While Parent IsNot Nothing
+                     If TypeOf Parent Is TabPage Then f.TabControl1.SelectedTab = CType(Parent, TabPage)
+                     Parent = Parent.Parent
+                 End While
+                 Button.PerformClick()
+             End Sub)
+    End Sub
+
+    ''' <summary>Clicks the cells of the preview grid given as (row, column) pairs, as a user selecting them.</summary>
+    Public Sub SelectPreview(ParamArray cells As Integer())
+        [Do](Sub(f)
+                 f.DGVPreView.ClearSelection()
+                 For i = 0 To cells.Length - 1 Step 2
+                     f.DGVPreView.Item(cells(i + 1), cells(i)).Selected = True
+                 Next
+                 f.DGVPreView.CurrentCell = f.DGVPreView.Item(cells(1), cells(0))
+                 f.DGVPreView.ClearSelection()
+                 For i = 0 To cells.Length - 1 Step 2
+                     f.DGVPreView.Item(cells(i + 1), cells(i)).Selected = True
+                 Next
+             End Sub)
+    End Sub
+
+    ''' <summary>The rows of the list of entries to write, each as its seven cells joined by "|".</summary>
+    Public Function Entries() As List(Of String)
+        Return [Get](Function(f)
+                         Dim Rows As New List(Of String)
+                         For i = 0 To f.DGVZuSchreibendeDienste.Rows.Count - 2
+                             Dim Cells As New List(Of String)
+                             For c = 0 To 6
+                                 Cells.Add(CStr(f.DGVZuSchreibendeDienste.Item(c, i).Value))
+                             Next
+                             Rows.Add(String.Join("|", Cells))
+                         Next
+                         Return Rows
+                     End Function)
+    End Function
+
+    ''' <summary>The row of the preview grid that holds the date (yyyy/MM/dd).</summary>
+    Public Function PreviewRow(datum As String) As Integer
+        Return [Get](Function(f)
+                         For i = 0 To f.DGVPreView.Rows.Count - 1
+                             If CStr(f.DGVPreView.Item(f.PreviewDatum.Index, i).Value) = datum Then Return i
+                         Next
+                         Return -1
+                     End Function)
+    End Function
+
+    ''' <summary>The first preview row, from the given row on, whose weekday (Sunday = 1) is the given one.</summary>
+    Public Function PreviewRowOn(weekday As Integer, Optional from As Integer = 0) As Integer
+        Return [Get](Function(f)
+                         For i = from To f.DGVPreView.Rows.Count - 1
+                             If Microsoft.VisualBasic.Weekday(CDate(f.DGVPreView.Item(f.PreviewDatum.Index, i).Value), FirstDayOfWeek.Sunday) = weekday Then Return i
+                         Next
+                         Return -1
+                     End Function)
+    End Function
+
+    ''' <summary>The events of one calendar of the stand-in's file, as "summary|start|end".</summary>
+    Public Shared Function CalendarEvents(summary As String) As List(Of String)
+        Dim Found As New List(Of String)
+        For Each Calendar In LoadCalendar()("Calendars")
+            If CStr(Calendar("Summary")) = summary Then
+                For Each Item In Calendar("Events")
+                    Found.Add(CStr(Item("Summary")) & "|" & PointInTime(Item("Start")) & "|" & PointInTime(Item("End")))
+                Next
+            End If
+        Next
+        Return Found
+    End Function
+
+    Private Shared Function LoadCalendar() As JObject
+        Using Reader As New Newtonsoft.Json.JsonTextReader(New StringReader(File.ReadAllText(CalendarFile))) With {.DateParseHandling = Newtonsoft.Json.DateParseHandling.None}
+            Return JObject.Load(Reader)
+        End Using
+    End Function
+
+    Private Shared Function PointInTime(value As JToken) As String
+        If value("DateTime") IsNot Nothing Then Return CStr(value("DateTime"))
+        Return CStr(value("Date"))
+    End Function
+
+    ''' <summary>Adds an event to one calendar of the stand-in's file, as the user would in Google.</summary>
+    Public Shared Sub AddCalendarEvent(summary As String, title As String, start As JObject, [end] As JObject, Optional description As String = Nothing)
+        Dim Content = LoadCalendar()
+        For Each Calendar In Content("Calendars")
+            If CStr(Calendar("Summary")) = summary Then
+                CType(Calendar("Events"), JArray).Add(New JObject(New JProperty("Id", Guid.NewGuid.ToString("N")), New JProperty("Summary", title),
+                    New JProperty("Description", description), New JProperty("Start", start), New JProperty("End", [end])))
+            End If
+        Next
+        File.WriteAllText(CalendarFile, Content.ToString())
+    End Sub
+
+    Public Shared Function Day(datum As Date) As JObject
+        Return New JObject(New JProperty("Date", datum.ToString("yyyy-MM-dd")))
+    End Function
+
+    Public Shared Function Time(moment As Date) As JObject
+        Return New JObject(New JProperty("DateTime", moment.ToString("yyyy-MM-ddTHH:mm:ss")))
+    End Function
+
+    Private Sub OnTick(sender As Object, e As EventArgs)
+        Dim Open As New List(Of Form)
+        For Each Item As Form In Application.OpenForms
+            Open.Add(Item)
+        Next
+        For Each Item In Open
+            If TypeOf Item Is FormDienstplanVELLATEC Then
+                If Form Is Nothing AndAlso Item.Visible AndAlso Not CType(Item, FormDienstplanVELLATEC).Startup Then
+                    Form = CType(Item, FormDienstplanVELLATEC)
+                    Ready.Set()
+                End If
+            ElseIf Item.Modal AndAlso Item.Visible Then
+                Answer(Item)
+            End If
+        Next
+    End Sub
+
+    Private Sub Answer(dialog As Form)
+        Dim Text = dialog.Text
+        Dim Message = dialog.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+        If Message IsNot Nothing Then
+            Text &= ": " & CStr(Message.GetValue(dialog))
+        Else
+            For Each Item As Control In dialog.Controls
+                If TypeOf Item Is Label Or TypeOf Item Is RichTextBox Then Text &= ": " & Item.Text
+            Next
+        End If
+        Dim Given As Reply = Nothing
+        SyncLock Answers
+            If Answers.Count > 0 Then Given = Answers.Dequeue()
+        End SyncLock
+        SyncLock Shown
+            Shown.Add(If(Given Is Nothing, "UNEXPECTED ", "") & Text)
+        End SyncLock
+        If Given Is Nothing Then
+            dialog.DialogResult = DialogResult.Cancel
+        Else
+            If Given.Prepare IsNot Nothing Then Given.Prepare(dialog)
+            dialog.DialogResult = Given.Result
+        End If
+    End Sub
+
+    ''' <summary>The texts of the message boxes and dialogs so far, for an assertion.</summary>
+    Public ReadOnly Property ShownText As String
+        Get
+            SyncLock Shown
+                Return String.Join(vbLf, Shown)
+            End SyncLock
+        End Get
+    End Property
+
+    ''' <summary>Closes the window without its closing prompts; every answer given must have been used.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Form IsNot Nothing Then
+            [Do](Sub(f)
+                     f.ChangeMATable = False
+                     f.ChangeGoogleLink = False
+                     f.ChangeDiensteTable = False
+                     f.Close()
+                 End Sub)
+        End If
+        UiThread.Join(30000)
+        Assert.DoesNotContain("UNEXPECTED", ShownText)
+        Assert.Equal(0, Answers.Count)
+    End Sub
+End Class
