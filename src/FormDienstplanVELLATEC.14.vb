@@ -87,8 +87,8 @@ Partial Public Class FormDienstplanVELLATEC
         objSheet2.Cells(1, 1).Value = "Zeitraum:"
         objSheet2.Cells(1, 2).Value = (DGVZuSchreibendeDienste.Item(DiensteDatum.Index, 0).Value) + ""
         If DGVZuSchreibendeDienste.Rows.Count - 1 > 0 Then
-            objSheet1.Cells(1, 1).Value = (DGVZuSchreibendeDienste.Item(DiensteDatum.Index, DGVZuSchreibendeDienste.Rows.Count - 2).Value) + ""
-            objSheet2.Cells(1, 1).Value = (DGVZuSchreibendeDienste.Item(DiensteDatum.Index, DGVZuSchreibendeDienste.Rows.Count - 2).Value) + ""
+            objSheet1.Cells(1, 3).Value = (DGVZuSchreibendeDienste.Item(DiensteDatum.Index, DGVZuSchreibendeDienste.Rows.Count - 2).Value) + ""
+            objSheet2.Cells(1, 3).Value = (DGVZuSchreibendeDienste.Item(DiensteDatum.Index, DGVZuSchreibendeDienste.Rows.Count - 2).Value) + ""
         End If
 
         'write the header from Preview-List

@@ -15,8 +15,10 @@ Public NotInheritable Class App
     Public Shared ReadOnly SetupPath As String = Path.Combine(Home, "VELLATEC", "Setup")
     Public Shared ReadOnly Top As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", ".."))
     Public Shared ReadOnly TokenFile As String = Path.Combine(Home, ".local", "share", "google-filedatastore", "Calendar.VELLATEC.Sample", "Google.Apis.Auth.OAuth2.Responses.TokenResponse-user")
-    Public Shared ReadOnly CalendarFile As String = Path.GetFullPath("GoogleCalendar.json")
-    Public Shared ReadOnly TempFolder As String = Path.GetFullPath("C:/Temp")
+    ''' <summary>The working folder: the program's C:\Temp paths land here, as the start command sets it up.</summary>
+    Public Shared ReadOnly Work As String = Path.Combine(Home, "work")
+    Public Shared ReadOnly CalendarFile As String = Path.Combine(Work, "GoogleCalendar.json")
+    Public Shared ReadOnly TempFolder As String = Path.Combine(Work, "C:", "Temp")
 
     Public Form As FormDienstplanVELLATEC
     Public ReadOnly Shown As New List(Of String)
@@ -31,9 +33,11 @@ Public NotInheritable Class App
 
     ''' <summary>Clears what an earlier run left, then prepares the files that the start needs.</summary>
     Public Shared Sub Clean(Optional signedIn As Boolean = True)
-        For Each Folder In {Path.Combine(Home, "VELLATEC"), TempFolder, Path.Combine(Home, ".mono", "registry")}
+        For Each Folder In {Path.Combine(Home, "VELLATEC"), Work, Path.Combine(Home, ".mono", "registry")}
             If Directory.Exists(Folder) Then Directory.Delete(Folder, True)
         Next
+        Directory.CreateDirectory(TempFolder)
+        Environment.CurrentDirectory = Work
         File.Copy(Path.Combine(Top, "stubs", "GoogleCalendar.json"), CalendarFile, True)
         Environment.SetEnvironmentVariable("DIENSTPLAN_GOOGLE_CALENDAR", CalendarFile)
         Directory.CreateDirectory(Path.GetDirectoryName(TokenFile))
@@ -106,6 +110,22 @@ Public NotInheritable Class App
                  Next
              End Sub)
     End Sub
+
+    ''' <summary>Picks the duty in its grid, selects the preview cells given as (row, column) pairs, and clicks "Füge Dienst hinzu".</summary>
+    Public Sub AddDuty(duty As String, ParamArray cells As Integer())
+        [Do](Sub(f)
+                 For Each Row As DataGridViewRow In f.DGVDienst.Rows
+                     If CStr(Row.Cells(0).Value) = duty Then f.DGVDienst.CurrentCell = Row.Cells(0)
+                 Next
+             End Sub)
+        If cells.Length > 0 Then SelectPreview(cells) Else [Do](Sub(f) f.DGVPreView.ClearSelection())
+        Click(Function(f) f.ButtonAddDienst)
+    End Sub
+
+    ''' <summary>The preview column of a person.</summary>
+    Public Function Column(name As String) As Integer
+        Return [Get](Function(f) CInt(f.newDictNamenPreviewColumn(name)))
+    End Function
 
     ''' <summary>The rows of the list of entries to write, each as its seven cells joined by "|".</summary>
     Public Function Entries() As List(Of String)
@@ -248,7 +268,7 @@ Public NotInheritable Class App
                  End Sub)
         End If
         UiThread.Join(30000)
-        Assert.DoesNotContain("UNEXPECTED", ShownText)
+        Assert.False(ShownText.Contains("UNEXPECTED"), ShownText)
         Assert.Equal(0, Answers.Count)
     End Sub
 End Class
