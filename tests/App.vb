@@ -244,7 +244,7 @@ Public NotInheritable Class App
             dialog.DialogResult = DialogResult.Cancel
         Else
             If Given.Prepare IsNot Nothing Then Given.Prepare(dialog)
-            dialog.DialogResult = Given.Result
+            If dialog.Visible Then dialog.DialogResult = Given.Result
         End If
     End Sub
 
@@ -257,9 +257,24 @@ Public NotInheritable Class App
         End Get
     End Property
 
+    ''' <summary>Prepares a file dialog: types the path into its file name box and clicks its Open button.</summary>
+    Public Shared Function ChooseFile(fileName As String) As Action(Of Form)
+        Return Sub(dialog)
+                   Dim Controls As New List(Of Control)(dialog.Controls.Cast(Of Control))
+                   Controls.First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.Text = "").Text = fileName
+                   CType(Controls.First(Function(c) TypeOf c Is Button AndAlso c.Text = "Open"), Button).PerformClick()
+               End Sub
+    End Function
+
+    ''' <summary>Closes the window as the user does, with its prompts, and waits until the program has ended.</summary>
+    Public Sub CloseWindow()
+        [Do](Sub(f) f.Close())
+        UiThread.Join(30000)
+    End Sub
+
     ''' <summary>Closes the window without its closing prompts; every answer given must have been used.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
-        If Form IsNot Nothing Then
+        If UiThread.IsAlive Then
             [Do](Sub(f)
                      f.ChangeMATable = False
                      f.ChangeGoogleLink = False
