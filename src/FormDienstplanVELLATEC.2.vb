@@ -213,6 +213,11 @@ Partial Public Class FormDienstplanVELLATEC
             End If
         End If
 
+        ' The weekday of the weekly report as last chosen. Startup keeps the radio buttons from saving
+        ' it again or asking.
+        RapportDay = [Enum].Parse(GetType(FirstDayOfWeek), GetSetting(Me.ProductName, "Rapport", "Day", RapportDay.ToString))
+        CType({RadioButton1, RadioButton2, RadioButton3, RadioButton4, RadioButton5}(RapportDay - FirstDayOfWeek.Monday), RadioButton).Checked = True
+
         'Set des Preview-DGV
         SetDGVPreView(True, DoAddRapportToICS)
 

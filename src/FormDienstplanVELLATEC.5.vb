@@ -65,6 +65,19 @@ Partial Public Class FormDienstplanVELLATEC
                 DGVPreView.Rows(DGVPreView.Rows.Count - 1).DefaultCellStyle.BackColor = Drawing.Color.LightGray
             End If
 
+            ' The weekly report: a row for all staff on each RapportDay, unless that date has one.
+            If AddRapportToICS And Weekday(PreviewDate, FirstDayOfWeek.Sunday) = RapportDay Then
+                Dim RapportExists As Boolean = False
+                For r As Integer = 0 To DGVZuSchreibendeDienste.Rows.Count - 2
+                    If DGVZuSchreibendeDienste(DiensteDatum.Index, r).Value = PreviewDate And DGVZuSchreibendeDienste(DiensteDienst.Index, r).Value = "Rapport" Then RapportExists = True
+                Next
+                If Not RapportExists Then
+                    DGVZuSchreibendeDienste.Rows.Add(AllMPA, PreviewDate, "Rapport", newDictDiensteNamen("Rapport")(0), newDictDiensteNamen("Rapport")(1), "", "Rapport")
+                    SetDGVRowColor("Rapport", DGVZuSchreibendeDienste, True, 0, DGVZuSchreibendeDienste.Rows.Count - 2)
+                End If
+                CheckPreViewExist(PreviewDate, "", "Rapport", AllMPA, "Rapport", False)
+            End If
+
             If PreviewMonat = 2 Then
                 If i = 28 And PreviewJahr Mod 4 <> 0 Then
                     ' The following Next raises i to 1, so the next row is day 1 of the next

@@ -52,7 +52,7 @@ Partial Public Class FormDienstplanVELLATEC
                 Dim Exists As Boolean = False
                 For i = 0 To DGVZuSchreibendeDienste.Rows.Count - 2
                     'nun wird überprüft ob dieser special Dienst an diesem Datum schon eingetragen ist
-                    If DGVZuSchreibendeDienste(DienstDienst.Index, i).Value = Dienst And DGVZuSchreibendeDienste(DiensteDatum.Index, i).Value = DatumString Then
+                    If DGVZuSchreibendeDienste(DiensteDienst.Index, i).Value = Dienst And DGVZuSchreibendeDienste(DiensteDatum.Index, i).Value = DatumString Then
                         Exists = True
                         AddToDebugWindow("Dienst exestiert schon: " + Dienst + " " + DatumString)
                         Exit For
