@@ -284,8 +284,8 @@ Partial Public Class FormDienstplanVELLATEC
             Dim DienstEnde
             Dim Bemerkung
 
-            iRow = DGVZuSchreibendeDienste.Rows.Count - 2
-            ' With only the new-entry row present, Count - 2 is -1, so pasting starts at row 0.
+            iRow = DGVZuSchreibendeDienste.Rows.Count - 1
+            ' Count - 1 is the new-entry row, so the pasted lines follow the entries already there.
             If iRow < 0 Then
                 iRow = 0
             End If

@@ -164,6 +164,8 @@ Partial Public Class FormDienstplanVELLATEC
                     ' Together with the line above, "Spät" becomes "Spät 2" on "Mo" and goes back
                     ' to "Spät" on any other day, so either choice fits the day.
                     If Dienst = "Spät 2" And Tag <> "Mo" Then Dienst = "Spät"
+                    ' The times follow the duty that the column or the weekday chose.
+                    Start = newDictDiensteNamen(Dienst)(0) : Ende = newDictDiensteNamen(Dienst)(1)
 
                     If DGVPreView.SelectedCells(j).ColumnIndex > PreviewSpaet.Index Then
                         MA = DGVPreView.Columns(DGVPreView.SelectedCells(j).ColumnIndex).HeaderText

@@ -96,19 +96,30 @@ Public NotInheritable Class App
              End Sub)
     End Sub
 
-    ''' <summary>Clicks the cells of the preview grid given as (row, column) pairs, as a user selecting them.</summary>
+    ''' <summary>Selects the preview cells given as (row, column) pairs, as a click and a Ctrl+click each would: the first becomes the current cell.</summary>
     Public Sub SelectPreview(ParamArray cells As Integer())
         [Do](Sub(f)
-                 f.DGVPreView.ClearSelection()
-                 For i = 0 To cells.Length - 1 Step 2
-                     f.DGVPreView.Item(cells(i + 1), cells(i)).Selected = True
-                 Next
                  f.DGVPreView.CurrentCell = f.DGVPreView.Item(cells(1), cells(0))
                  f.DGVPreView.ClearSelection()
                  For i = 0 To cells.Length - 1 Step 2
                      f.DGVPreView.Item(cells(i + 1), cells(i)).Selected = True
                  Next
              End Sub)
+        Raise(Function(f) f.DGVPreView, "OnCellClick", New DataGridViewCellEventArgs(cells(1), cells(0)))
+        Raise(Function(f) f.DGVPreView, "OnMouseCaptureChanged", EventArgs.Empty)
+    End Sub
+
+    ''' <summary>Raises an event of a control through its On... method, as the control does on the user's input.</summary>
+    Public Sub Raise(find As Func(Of FormDienstplanVELLATEC, Control), method As String, args As EventArgs)
+        [Do](Sub(f)
+                 Dim Target = find(f)
+                 Target.GetType().GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {args.GetType()}, Nothing).Invoke(Target, {args})
+             End Sub)
+    End Sub
+
+    ''' <summary>A key pressed in a control.</summary>
+    Public Sub Key(find As Func(Of FormDienstplanVELLATEC, Control), keyData As Keys)
+        Raise(find, "OnKeyDown", New KeyEventArgs(keyData))
     End Sub
 
     ''' <summary>Picks the duty in its grid, selects the preview cells given as (row, column) pairs, and clicks "Füge Dienst hinzu".</summary>

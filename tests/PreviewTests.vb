@@ -35,11 +35,14 @@ Public Class PreviewTests
     Public Sub RebuildKeepsEntriesAndAddsRapportOnlyOnce()
         Using App = Dienstplan.Tests.App.Start()
             Dim Row = App.PreviewRowOn(3)
+            Dim Datum = App.Get(Function(f) CStr(f.DGVPreView.Item(f.PreviewDatum.Index, Row).Value))
             App.AddDuty("Spät", Row, App.Column("Sofia R."))
+            ' The preview is rebuilt from the date chosen in the calendar, here the clicked one.
             App.Expect(DialogResult.OK)
             App.Click(Function(f) f.ButtonReread)
+            Assert.Contains("Startdatum : " & Datum, App.ShownText)
             AssertRapportOn(App, 6)
-            Assert.Equal("Sofia R.", App.Get(Function(f) f.DGVPreView.Item(f.PreviewSpaet.Index, Row).Value))
+            Assert.Equal("Sofia R.", App.Get(Function(f) f.DGVPreView.Item(f.PreviewSpaet.Index, App.PreviewRow(Datum)).Value))
             ' Without "Addiere Rapport" the deleted Rapport rows stay away.
             App.Expect(DialogResult.OK)
             App.Click(Function(f) f.ButtonDelAllDienste)

@@ -17,9 +17,10 @@ Public Class WriteTests
             Dim Names = Book.Where(Function(l) l.StartsWith("Dienstplan_VELLATEC_") Or l = "ICS_Daten" Or l = "Setup_Daten").ToArray()
             Assert.Equal({"Dienstplan_VELLATEC_" & First.Year & "-" & First.Month, "Dienstplan_VELLATEC_" & First.AddMonths(1).Year & "-" & First.AddMonths(1).Month, "ICS_Daten", "Setup_Daten"}, Names)
             Dim Datum = App.Get(Function(f) CStr(f.DGVPreView.Item(f.PreviewDatum.Index, Thursday).Value))
-            ' The period: start beside "Zeitraum:", end beside the start.
-            Assert.Equal("Zeitraum:" & vbTab & Datum & vbTab & Datum, Book(1))
-            Assert.Contains("Anna B." & vbTab & Datum & vbTab & "Früh" & vbTab & "07:00" & vbTab & "16:30", Book(Array.IndexOf(Book, "ICS_Daten") + 2))
+            ' The period of the entries: start beside "Zeitraum:", end beside the start.
+            Dim Dates = App.Entries().Select(Function(e) e.Split("|"c)(1)).OrderBy(Function(d) d).ToList()
+            Assert.Equal("Zeitraum:" & vbTab & Dates.First() & vbTab & Dates.Last(), Book(1))
+            Assert.Contains("Anna B." & vbTab & Datum & vbTab & "Früh" & vbTab & "07:00" & vbTab & "16:30" & vbTab & vbTab, Book.Skip(Array.IndexOf(Book, "ICS_Daten")))
             Assert.Contains("Sofia R.", String.Join(vbLf, Book.Skip(Array.IndexOf(Book, "Setup_Daten"))))
         End Using
     End Sub
@@ -37,8 +38,8 @@ Public Class WriteTests
             Assert.Contains("SUMMARY:Anna B. Früh", File.ReadAllText(Path.Combine(App.TempFolder, "ImportToGoogleCalendar_VELLATEC.ics")))
             Assert.Contains("SUMMARY:Tom Kinder Bringen", File.ReadAllText(Path.Combine(App.TempFolder, "ImportToGoogleCalendar_Tom.ics")))
             Assert.DoesNotContain("Anna B.", File.ReadAllText(Path.Combine(App.TempFolder, "ImportToGoogleCalendar_Lena.ics")))
-            Assert.Single(App.CalendarEvents("Anna B."))
-            Assert.Single(App.CalendarEvents("VELLATEC MPA"))
+            Assert.Single(App.CalendarEvents("Anna B."), Function(e) e.StartsWith("Anna B. Früh"))
+            Assert.Single(App.CalendarEvents("VELLATEC MPA"), Function(e) e.StartsWith("Anna B. Früh"))
             Dim Draft = File.ReadAllText("Mailentwurf_anna.b@praxis.example.txt")
             Assert.Contains("Attachment: C:\Temp\ImportToGoogleCalendar_Anna_B.ics", Draft)
             Assert.Contains("Attachment: C:\Temp\ImportToGoogleCalendar_Tom.ics", File.ReadAllText("Mailentwurf_tom.b@firma.example.txt"))
