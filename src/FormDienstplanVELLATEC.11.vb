@@ -178,7 +178,7 @@ Partial Public Class FormDienstplanVELLATEC
             ' message.
             Dim SuchEndDat = EndDatumZeit
             Err.Clear()
-            EndDatumZeit = DateAdd(DateInterval.Day, 1, DateTime.Parse(EndDatumZeit))     'Google Kalender Format ist Endtag+1
+            EndDatumZeit = DateAdd(DateInterval.Day, 1, DateTime.Parse(EndDatumZeit)).ToString("yyyy-MM-dd")     'Google Kalender Format ist Endtag+1
             EndDate = New Data.EventDateTime() With {.Date = (EndDatumZeit)}
             If Err.Number <> 0 Then
                 TabControl1.SelectedTab = TabPageDebug

@@ -114,7 +114,7 @@ Partial Public Class FormDienstplanVELLATEC
                 End If
                 ' A timed start overrides the all-day Date when both are present.
                 If eventItem.Start.DateTime.HasValue Then
-                    ZeitVonAlt = eventItem.Start.DateTime.ToString
+                    ZeitVonAlt = eventItem.Start.DateTime.Value.ToString("yyyy-MM-dd HH:mm:ss")
                 End If
             End If
             If Not eventItem.End Is Nothing Then
@@ -122,7 +122,7 @@ Partial Public Class FormDienstplanVELLATEC
                     ZeitBisAlt = eventItem.End.Date.ToString
                 End If
                 If eventItem.End.DateTime.HasValue Then
-                    ZeitBisAlt = eventItem.End.DateTime.ToString
+                    ZeitBisAlt = eventItem.End.DateTime.Value.ToString("yyyy-MM-dd HH:mm:ss")
                 End If
             End If
 

@@ -1,0 +1,23 @@
+Imports Dienstplan
+
+''' <summary>Job 12 and the Google rules that jobs 1 and 10 rest on.</summary>
+<Collection("UI")>
+Public Class GoogleTests
+
+    <Fact>
+    Public Sub OldGoogleEntriesAreReadBackIntoTheList()
+        Using App = Dienstplan.Tests.App.Start()
+            Dim Wednesday = App.PreviewRowOn(4, 7)
+            Dim Datum = App.Get(Function(f) CStr(f.DGVPreView.Item(f.PreviewDatum.Index, Wednesday).Value))
+            App.AddDuty("Früh", Wednesday, App.Column("Lena K."))
+            App.Expect(DialogResult.OK, Sub(d) CType(d, FormAskForAdd).CheckBoxCreatExcel.Checked = False)
+            App.Click(Function(f) f.ButtonCreateICS)
+            App.Expect(DialogResult.OK)
+            App.Expect(DialogResult.OK)
+            App.Click(Function(f) f.ButtonAddGoogleToDGV)
+            Assert.Contains("Wirklich alle Dienste löschen", App.ShownText)
+            Assert.Contains("Lena K.|" & Datum & "|Früh|07:00|16:30||", App.Entries())
+            Assert.Equal("Lena K.", App.Get(Function(f) f.DGVPreView.Item(f.PreviewFrueh.Index, App.PreviewRow(Datum)).Value))
+        End Using
+    End Sub
+End Class
