@@ -117,6 +117,25 @@ Public NotInheritable Class App
              End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Types the text into a cell of a grid, as the user does: begin the edit, type, leave the cell.
+    ''' Mono's grid raises CellEndEdit before the value is in the cell and a new row is added, then
+    ''' moves to the new row; the cell is made current again and CellEndEdit raised once more, as the
+    ''' Windows grid that the program was written for does.
+    ''' </summary>
+    Public Sub EditCell(find As Func(Of FormDienstplanVELLATEC, DataGridView), column As Integer, row As Integer, text As String)
+        [Do](Sub(f)
+                 Dim Grid = find(f)
+                 Grid.CurrentCell = Grid.Item(column, row)
+                 Grid.BeginEdit(True)
+                 Grid.EditingControl.Text = text
+                 Grid.NotifyCurrentCellDirty(True)
+                 Grid.EndEdit()
+                 Grid.CurrentCell = Grid.Item(column, row)
+             End Sub)
+        Raise(find, "OnCellEndEdit", New DataGridViewCellEventArgs(column, row))
+    End Sub
+
     ''' <summary>A key pressed in a control.</summary>
     Public Sub Key(find As Func(Of FormDienstplanVELLATEC, Control), keyData As Keys)
         Raise(find, "OnKeyDown", New KeyEventArgs(keyData))
@@ -275,6 +294,11 @@ Public NotInheritable Class App
                    Controls.First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.Text = "").Text = fileName
                    CType(Controls.First(Function(c) TypeOf c Is Button AndAlso c.Text = "Open"), Button).PerformClick()
                End Sub
+    End Function
+
+    ''' <summary>Waits until the program has ended; False when it still runs after ten seconds.</summary>
+    Public Function Ended() As Boolean
+        Return UiThread.Join(10000)
     End Function
 
     ''' <summary>Closes the window as the user does, with its prompts, and waits until the program has ended.</summary>
