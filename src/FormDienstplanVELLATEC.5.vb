@@ -27,6 +27,7 @@ Partial Public Class FormDienstplanVELLATEC
             PreviewBeginTag = 1
             ' December rolls over to January of the next year.
             PreviewMonat = System.DateTime.Now.Month + 1
+            PreviewJahr = System.DateTime.Now.Year
             If PreviewMonat > 12 Then
                 PreviewMonat = 1
                 PreviewJahr += 1
