@@ -172,6 +172,16 @@ Public NotInheritable Class App
                      End Function)
     End Function
 
+    ''' <summary>The date (yyyy/MM/dd) of a preview row.</summary>
+    Public Function Datum(row As Integer) As String
+        Return [Get](Function(f) CStr(f.DGVPreView.Item(f.PreviewDatum.Index, row).Value))
+    End Function
+
+    ''' <summary>The colour of a preview cell.</summary>
+    Public Function CellColor(row As Integer, column As Integer) As Color
+        Return [Get](Function(f) f.DGVPreView.Item(column, row).Style.BackColor)
+    End Function
+
     ''' <summary>The row of the preview grid that holds the date (yyyy/MM/dd).</summary>
     Public Function PreviewRow(datum As String) As Integer
         Return [Get](Function(f)

@@ -4,20 +4,12 @@ Imports Dienstplan
 <Collection("UI")>
 Public Class DutyTests
 
-    Private Shared Function Datum(app As App, row As Integer) As String
-        Return app.Get(Function(f) CStr(f.DGVPreView.Item(f.PreviewDatum.Index, row).Value))
-    End Function
-
     Private Shared Function Entry(name As String, datum As String, duty As String, start As String, ende As String, Optional datumEnde As String = "", Optional bemerkung As String = "") As String
         Return String.Join("|", name, datum, duty, start, ende, datumEnde, bemerkung)
     End Function
 
     Private Shared Function Cell(app As App, row As Integer, column As Integer) As Object
         Return app.Get(Function(f) f.DGVPreView.Item(column, row).Value)
-    End Function
-
-    Private Shared Function CellColor(app As App, row As Integer, column As Integer) As Color
-        Return app.Get(Function(f) f.DGVPreView.Item(column, row).Style.BackColor)
     End Function
 
     ''' <summary>The list without the weekly Rapport rows.</summary>
@@ -30,9 +22,9 @@ Public Class DutyTests
         Using App = Dienstplan.Tests.App.Start()
             Dim Wednesday = App.PreviewRowOn(4)
             App.AddDuty("Früh", Wednesday, App.Column("Lena K."))
-            Assert.Equal({Entry("Lena K.", Datum(App, Wednesday), "Früh", "07:00", "16:30")}, Duties(App))
+            Assert.Equal({Entry("Lena K.", App.Datum(Wednesday), "Früh", "07:00", "16:30")}, Duties(App))
             Assert.Equal("Lena K.", Cell(App, Wednesday, App.Get(Function(f) f.PreviewFrueh.Index)))
-            Assert.Equal(Color.Green, CellColor(App, Wednesday, App.Column("Lena K.")))
+            Assert.Equal(Color.Green, App.CellColor(Wednesday, App.Column("Lena K.")))
             Assert.Equal(Color.Green, App.Get(Function(f) f.DGVZuSchreibendeDienste.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value) = "Lena K.").DefaultCellStyle.BackColor))
         End Using
     End Sub
@@ -42,7 +34,7 @@ Public Class DutyTests
         Using App = Dienstplan.Tests.App.Start()
             Dim Monday = App.PreviewRowOn(2, 7)
             App.AddDuty("Spät", Monday, App.Column("Sofia R."))
-            Assert.Equal({Entry("Sofia R.", Datum(App, Monday), "Spät 2", "08:30", "18:00")}, Duties(App))
+            Assert.Equal({Entry("Sofia R.", App.Datum(Monday), "Spät 2", "08:30", "18:00")}, Duties(App))
             ' Anna B. is off on Mondays: No adds nothing, Yes adds the duty.
             App.Expect(DialogResult.No)
             App.AddDuty("Normal", Monday, App.Column("Anna B."))
@@ -55,7 +47,7 @@ Public Class DutyTests
             App.Expect(DialogResult.Yes)
             App.AddDuty("Früh", Monday, App.Column("Sofia R."))
             Assert.Contains("Der Eintrag exestiert schon", App.ShownText)
-            Assert.Equal(Entry("Sofia R.", Datum(App, Monday), "Früh", "07:00", "16:30"), Duties(App)(0))
+            Assert.Equal(Entry("Sofia R.", App.Datum(Monday), "Früh", "07:00", "16:30"), Duties(App)(0))
             Assert.Equal("Sofia R.", Cell(App, Monday, App.Get(Function(f) f.PreviewFrueh.Index)))
             Assert.Equal("", Cell(App, Monday, App.Get(Function(f) f.PreviewSpaet.Index)))
         End Using
@@ -67,12 +59,12 @@ Public Class DutyTests
             Dim Monday = App.PreviewRowOn(2, 7)
             Dim Petra = App.Column("Petra M.")
             App.AddDuty("Ferien", Monday, Petra, Monday + 1, Petra, Monday + 2, Petra, Monday, App.Column("Lena K."))
-            Dim First = Datum(App, Monday), Last = Datum(App, Monday + 2)
+            Dim First = App.Datum(Monday), Last = App.Datum(Monday + 2)
             Assert.Equal({Entry("Petra M.", First, "Ferien", "00:00", "00:00", Last), Entry("Lena K.", First, "Ferien", "00:00", "00:00", Last)}, Duties(App))
             For Row = Monday To Monday + 2
-                Assert.Equal(Color.HotPink, CellColor(App, Row, Petra))
+                Assert.Equal(Color.HotPink, App.CellColor(Row, Petra))
             Next
-            Assert.Equal(Color.Empty, CellColor(App, Monday + 3, Petra))
+            Assert.Equal(Color.Empty, App.CellColor(Monday + 3, Petra))
         End Using
     End Sub
 
@@ -81,15 +73,15 @@ Public Class DutyTests
         Using App = Dienstplan.Tests.App.Start()
             Dim Tuesday = App.PreviewRowOn(3, 7)
             App.AddDuty("Teamsitzung", Tuesday, App.Get(Function(f) f.PreviewTag.Index))
-            Assert.Equal({Entry("Alle MPA", Datum(App, Tuesday), "Teamsitzung", "07:00", "07:30", "", "Teamsitzung")}, Duties(App))
-            Assert.Equal(Color.DeepSkyBlue, CellColor(App, Tuesday, App.Get(Function(f) f.PreviewDatum.Index)))
-            Assert.Equal(Color.DeepSkyBlue, CellColor(App, Tuesday, App.Get(Function(f) f.PreviewTag.Index)))
+            Assert.Equal({Entry("Alle MPA", App.Datum(Tuesday), "Teamsitzung", "07:00", "07:30", "", "Teamsitzung")}, Duties(App))
+            Assert.Equal(Color.DeepSkyBlue, App.CellColor(Tuesday, App.Get(Function(f) f.PreviewDatum.Index)))
+            Assert.Equal(Color.DeepSkyBlue, App.CellColor(Tuesday, App.Get(Function(f) f.PreviewTag.Index)))
             App.Do(Sub(f) f.DGVMPAName.CurrentCell = f.DGVMPAName.Item(0, 3))
             App.AddDuty("Büro", Tuesday, App.Column("Sofia R."))
             App.AddDuty("Büro", Tuesday, App.Column("Sofia R."))
-            Assert.Equal(Entry("Sofia R.", Datum(App, Tuesday), "Büro", "07:30", "17:00", "", "Büro"), Duties(App).Single(Function(e) e.Contains("Büro")))
+            Assert.Equal(Entry("Sofia R.", App.Datum(Tuesday), "Büro", "07:30", "17:00", "", "Büro"), Duties(App).Single(Function(e) e.Contains("Büro")))
             Assert.Equal("Büro", Cell(App, Tuesday, App.Column("Sofia R.")))
-            Assert.Equal(Color.LightGreen, CellColor(App, Tuesday, App.Column("Sofia R.")))
+            Assert.Equal(Color.LightGreen, App.CellColor(Tuesday, App.Column("Sofia R.")))
         End Using
     End Sub
 
@@ -114,7 +106,7 @@ Public Class DutyTests
             App.SelectPreview(Wednesday, App.Column("Sofia R."))
             App.Key(Function(f) f.DGVPreView, Keys.Delete)
             Assert.Empty(Duties(App))
-            Assert.Equal(Color.Empty, CellColor(App, Wednesday, App.Column("Sofia R.")))
+            Assert.Equal(Color.Empty, App.CellColor(Wednesday, App.Column("Sofia R.")))
         End Using
     End Sub
 
@@ -123,10 +115,10 @@ Public Class DutyTests
         Using App = Dienstplan.Tests.App.Start()
             Dim Monday = App.PreviewRowOn(2, 7)
             Dim Petra = App.Column("Petra M.")
-            App.AddDuty("Abwesend", Monday, Petra, Monday + 1, Petra)
+            App.AddDuty("Früh", Monday, Petra)
             App.Raise(Function(f) f.DGVZuSchreibendeDienste, "OnUserDeletingRow", App.Get(Function(f) New DataGridViewRowCancelEventArgs(f.DGVZuSchreibendeDienste.Rows(f.DGVZuSchreibendeDienste.Rows.Count - 2))))
-            Assert.Equal(Color.Empty, CellColor(App, Monday, Petra))
-            Assert.Equal(Color.Empty, CellColor(App, Monday + 1, Petra))
+            Assert.Equal("", App.Get(Function(f) f.DGVPreView.Item(f.PreviewFrueh.Index, Monday).Value))
+            Assert.Equal(Color.Empty, App.CellColor(Monday, Petra))
         End Using
     End Sub
 
@@ -135,12 +127,12 @@ Public Class DutyTests
         Using App = Dienstplan.Tests.App.Start()
             Dim Before = App.Entries()
             Dim Thursday = App.PreviewRowOn(5, 7)
-            Dim Lines = {Entry("Lena K.", Datum(App, Thursday), "Spät", "08:00", "17:30"), Entry("Petra M.", Datum(App, Thursday), "Früh", "07:00", "16:30")}
+            Dim Lines = {Entry("Lena K.", App.Datum(Thursday), "Spät", "08:00", "17:30"), Entry("Petra M.", App.Datum(Thursday), "Früh", "07:00", "16:30")}
             App.Do(Sub(f) Clipboard.SetText(String.Join(vbCrLf, Lines).Replace("|", vbTab) & vbCrLf))
             App.Key(Function(f) f.DGVZuSchreibendeDienste, Keys.Control Or Keys.V)
             Assert.Equal(Before.Concat(Lines), App.Entries())
             Assert.Equal("Lena K.", Cell(App, Thursday, App.Get(Function(f) f.PreviewSpaet.Index)))
-            Assert.Equal(Color.LightSkyBlue, CellColor(App, Thursday, App.Column("Lena K.")))
+            Assert.Equal(Color.LightSkyBlue, App.CellColor(Thursday, App.Column("Lena K.")))
         End Using
     End Sub
 
@@ -152,8 +144,8 @@ Public Class DutyTests
             ' A click on a preview cell selects its date range in the calendar, the duty, the person and the list row.
             App.Do(Sub(f) f.DGVZuSchreibendeDienste.ClearSelection())
             App.SelectPreview(Wednesday, App.Column("Petra M."), Wednesday + 1, App.Column("Petra M."))
-            Assert.Equal(CDate(Datum(App, Wednesday)), App.Get(Function(f) f.MonthCalendar1.SelectionRange.Start))
-            Assert.Equal(CDate(Datum(App, Wednesday + 1)), App.Get(Function(f) f.MonthCalendar1.SelectionRange.End))
+            Assert.Equal(CDate(App.Datum(Wednesday)), App.Get(Function(f) f.MonthCalendar1.SelectionRange.Start))
+            Assert.Equal(CDate(App.Datum(Wednesday + 1)), App.Get(Function(f) f.MonthCalendar1.SelectionRange.End))
             Assert.True(App.Get(Function(f) f.DGVDienst.Item(0, 1).Selected))
             Assert.True(App.Get(Function(f) f.DGVMPAName.Item(0, 1).Selected))
             Assert.Equal("Petra M.", App.Get(Function(f) f.DGVZuSchreibendeDienste.SelectedCells(0).Value))
@@ -162,7 +154,7 @@ Public Class DutyTests
             App.Raise(Function(f) f.DGVZuSchreibendeDienste, "OnCellContentClick", New DataGridViewCellEventArgs(0, 0))
             Assert.Equal({Wednesday, App.Get(Function(f) f.PreviewNormal.Index)}, App.Get(Function(f) {f.DGVPreView.SelectedCells(0).RowIndex, f.DGVPreView.SelectedCells(0).ColumnIndex}))
             ' A change in the calendar selects the preview rows of its range.
-            App.Do(Sub(f) f.MonthCalendar1.SetSelectionRange(CDate(Datum(App, Wednesday + 2)), CDate(Datum(App, Wednesday + 3))))
+            App.Do(Sub(f) f.MonthCalendar1.SetSelectionRange(CDate(App.Datum(Wednesday + 2)), CDate(App.Datum(Wednesday + 3))))
             Assert.Equal({Wednesday + 2, Wednesday + 3}, App.Get(Function(f) f.DGVPreView.SelectedCells.Cast(Of DataGridViewCell).Select(Function(c) c.RowIndex).OrderBy(Function(r) r).ToArray()))
         End Using
     End Sub

@@ -8,7 +8,7 @@ Public Class GoogleTests
     Public Sub OldGoogleEntriesAreReadBackIntoTheList()
         Using App = Dienstplan.Tests.App.Start()
             Dim Wednesday = App.PreviewRowOn(4, 7)
-            Dim Datum = App.Get(Function(f) CStr(f.DGVPreView.Item(f.PreviewDatum.Index, Wednesday).Value))
+            Dim Datum = App.Datum(Wednesday)
             App.AddDuty("Früh", Wednesday, App.Column("Lena K."))
             App.Expect(DialogResult.OK, Sub(d) CType(d, FormAskForAdd).CheckBoxCreatExcel.Checked = False)
             App.Click(Function(f) f.ButtonCreateICS)

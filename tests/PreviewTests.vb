@@ -35,7 +35,7 @@ Public Class PreviewTests
     Public Sub RebuildKeepsEntriesAndAddsRapportOnlyOnce()
         Using App = Dienstplan.Tests.App.Start()
             Dim Row = App.PreviewRowOn(3)
-            Dim Datum = App.Get(Function(f) CStr(f.DGVPreView.Item(f.PreviewDatum.Index, Row).Value))
+            Dim Datum = App.Datum(Row)
             App.AddDuty("Spät", Row, App.Column("Sofia R."))
             ' The preview is rebuilt from the date chosen in the calendar, here the clicked one.
             App.Expect(DialogResult.OK)

@@ -4,14 +4,6 @@ Imports Dienstplan
 <Collection("UI")>
 Public Class RuleTests
 
-    Private Shared Function Datum(app As App, row As Integer) As String
-        Return app.Get(Function(f) CStr(f.DGVPreView.Item(f.PreviewDatum.Index, row).Value))
-    End Function
-
-    Private Shared Function CellColor(app As App, row As Integer, column As Integer) As Color
-        Return app.Get(Function(f) f.DGVPreView.Item(column, row).Style.BackColor)
-    End Function
-
     Private Shared Sub WriteSetup(name As String, ParamArray lines As String())
         Directory.CreateDirectory(App.SetupPath)
         File.WriteAllText(Path.Combine(App.SetupPath, name), String.Join(vbCrLf, lines) & vbCrLf)
@@ -29,9 +21,9 @@ Public Class RuleTests
                    "Früh#07:00#16:30#Green#False#", "Abwesend#00:00#00:00#Silver#False#", "Labor#09:00#12:00##True#")
         Using App As New App()
             Assert.Equal("Lena K.|Tom B.", App.Get(Function(f) String.Join("|", From r As DataGridViewRow In f.DGVMPAName.Rows Select CStr(r.Cells(0).Value))))
-            Assert.Equal(Color.Silver, CellColor(App, App.PreviewRowOn(2), App.Column("Lena K.")))
-            Assert.Equal(Color.Empty, CellColor(App, App.PreviewRowOn(3), App.Column("Lena K.")))
-            Assert.Equal(Color.Silver, CellColor(App, App.PreviewRowOn(6, 7), App.Column("Tom B.")))
+            Assert.Equal(Color.Silver, App.CellColor(App.PreviewRowOn(2), App.Column("Lena K.")))
+            Assert.Equal(Color.Empty, App.CellColor(App.PreviewRowOn(3), App.Column("Lena K.")))
+            Assert.Equal(Color.Silver, App.CellColor(App.PreviewRowOn(6, 7), App.Column("Tom B.")))
             Assert.Equal("C:\Temp\Tom_Fix.ics|Bringen|tom@firma.example", App.Get(Function(f) String.Join("|", {f.newDictSpecialICAL("Tom B.")(0), f.newDictSpecialICAL("Tom B.")(3), f.newDictSpecialICAL("Tom B.")(10)})))
             Assert.Equal("Bringen", App.Get(Function(f) f.DGVSetupMA.Item(f.Column2.Index + 2, 1).Value))
             Assert.False(App.Get(Function(f) f.newDictSpecialICAL.Exists("Lena K.")))
@@ -67,9 +59,9 @@ Public Class RuleTests
                 App.Do(Sub(f) f.MonthCalendar1.SetDate(CDate(Test(0))))
                 App.Expect(DialogResult.OK)
                 App.Click(Function(f) f.ButtonReread)
-                Assert.Equal(Test(0), Datum(App, 0))
+                Assert.Equal(Test(0), App.Datum(0))
                 Dim Count = App.Get(Function(f) f.DGVPreView.Rows.Count)
-                Assert.Equal(Test(1), Datum(App, Count - 1))
+                Assert.Equal(Test(1), App.Datum(Count - 1))
                 Assert.Equal(CInt(Test(2)), Count)
             Next
         End Using
@@ -82,14 +74,14 @@ Public Class RuleTests
             Dim Anna = App.Column("Anna B.")
             App.AddDuty("Ferien", Monday, Anna, Monday + 3, Anna)
             For Row = Monday To Monday + 3
-                Assert.Equal(Color.HotPink, CellColor(App, Row, Anna))
+                Assert.Equal(Color.HotPink, App.CellColor(Row, Anna))
             Next
             App.Do(Sub(f) f.DGVZuSchreibendeDienste.CurrentCell = f.DGVZuSchreibendeDienste.Item(0, f.DGVZuSchreibendeDienste.Rows.Count - 2))
             App.Click(Function(f) f.ButtonDelSelDienst)
             For Row = Monday To Monday + 2
-                Assert.Equal(Color.Silver, CellColor(App, Row, Anna))
+                Assert.Equal(Color.Silver, App.CellColor(Row, Anna))
             Next
-            Assert.Equal(Color.Empty, CellColor(App, Monday + 3, Anna))
+            Assert.Equal(Color.Empty, App.CellColor(Monday + 3, Anna))
         End Using
     End Sub
 
@@ -99,12 +91,12 @@ Public Class RuleTests
             App.Expect(DialogResult.OK)
             App.Click(Function(f) f.ButtonDelAllDienste)
             Dim Monday = App.PreviewRowOn(2, 7), NextMonday = App.PreviewRowOn(2, 14), Thursday = App.PreviewRowOn(5, 7)
-            Dim Day = Function(row As Integer) Datum(App, row).Replace("/", "")
+            Dim Day = Function(row As Integer) App.Datum(row).Replace("/", "")
             Dim Lines = {"Lena K.|2027/1/5|Normal|7.3|17||",
-                         "Petra M.|" & Datum(App, Monday) & "|Ferien|00:00|00:00|" & Datum(App, Monday + 2) & "|",
-                         "Alle MPA|" & Datum(App, Monday) & "|Teamsitzung|07:00|07:30||Teamsitzung",
-                         "Alle MPA|" & Datum(App, NextMonday) & "|Fortbildung|07:00|16:30||Fortbildung",
-                         "Anna B.|" & Datum(App, Thursday) & "|Früh|07:00|16:30||"}
+                         "Petra M.|" & App.Datum(Monday) & "|Ferien|00:00|00:00|" & App.Datum(Monday + 2) & "|",
+                         "Alle MPA|" & App.Datum(Monday) & "|Teamsitzung|07:00|07:30||Teamsitzung",
+                         "Alle MPA|" & App.Datum(NextMonday) & "|Fortbildung|07:00|16:30||Fortbildung",
+                         "Anna B.|" & App.Datum(Thursday) & "|Früh|07:00|16:30||"}
             App.Do(Sub(f) Clipboard.SetText(String.Join(vbCrLf, Lines).Replace("|", vbTab)))
             App.Key(Function(f) f.DGVZuSchreibendeDienste, Keys.Control Or Keys.V)
             App.Expect(DialogResult.OK, Sub(d) CType(d, FormAskForAdd).CheckBoxCreatExcel.Checked = False)
@@ -121,8 +113,8 @@ Public Class RuleTests
             Dim Tom = File.ReadAllText(Path.Combine(App.TempFolder, "ImportToGoogleCalendar_Tom.ics"))
             Assert.Contains("SUMMARY:Tom Kinder Bringen" & vbCrLf & "DESCRIPTION:Tom Kinder Bringen" & vbCrLf & "DTSTART:" & Day(Thursday) & "T070000" & vbCrLf & "DTEND:" & Day(Thursday) & "T080000" & vbCrLf, Tom)
             ' Google: a whole day ends the day after; all-staff rows skip a day off, but for Fortbildung.
-            Dim Iso = Function(row As Integer) Datum(App, row).Replace("/", "-")
-            Assert.Contains("Petra M. Ferien |" & Iso(Monday) & "|" & CDate(Datum(App, Monday + 2)).AddDays(1).ToString("yyyy-MM-dd"), App.CalendarEvents("Petra M."))
+            Dim Iso = Function(row As Integer) App.Datum(row).Replace("/", "-")
+            Assert.Contains("Petra M. Ferien |" & Iso(Monday) & "|" & CDate(App.Datum(Monday + 2)).AddDays(1).ToString("yyyy-MM-dd"), App.CalendarEvents("Petra M."))
             Assert.Contains(App.CalendarEvents("Lena K."), Function(e) e.StartsWith("Lena K./Alle MPA Teamsitzung|"))
             Assert.DoesNotContain(App.CalendarEvents("Anna B."), Function(e) e.Contains("Teamsitzung"))
             Assert.Contains(App.CalendarEvents("Anna B."), Function(e) e.StartsWith("Anna B./Alle MPA Fortbildung|"))
@@ -154,7 +146,7 @@ Public Class RuleTests
         Using App As New App(DialogResult.Yes, DialogResult.OK)
             Assert.Contains("- Max M.", App.ShownText)
             Assert.Equal({"Lena K.|2030/03/04|Früh|07:00|16:30||"}, App.Entries())
-            Assert.Equal(New Date(Today.Year, Today.Month, 1).AddMonths(1), CDate(Datum(App, 0)))
+            Assert.Equal(New Date(Today.Year, Today.Month, 1).AddMonths(1), CDate(App.Datum(0)))
         End Using
     End Sub
 End Class

@@ -41,7 +41,7 @@ Public Class StartTests
     Public Sub InsertedEventIsReadBackAndGoneAfterDeleteGoogleEvents()
         Using App = Dienstplan.Tests.App.Start()
             Dim Row = App.PreviewRowOn(3)
-            Dim Datum = App.Get(Function(f) CStr(f.DGVPreView.Item(f.PreviewDatum.Index, Row).Value))
+            Dim Datum = App.Datum(Row)
             App.Do(Sub(f) f.AddToGoogleCalendar("Lena K.", Replace(Datum, "/", "-") & "T07:00", Replace(Datum, "/", "-") & "T16:30", "Lena K. Früh", "Früh", False))
             Assert.Single(App.CalendarEvents("Lena K."))
             App.Click(Function(f) f.ButtonRefreshGoogleEntries)

@@ -16,7 +16,7 @@ Public Class WriteTests
             Dim First = App.Get(Function(f) CDate(f.DGVPreView.Item(f.PreviewDatum.Index, 0).Value))
             Dim Names = Book.Where(Function(l) l.StartsWith("Dienstplan_VELLATEC_") Or l = "ICS_Daten" Or l = "Setup_Daten").ToArray()
             Assert.Equal({"Dienstplan_VELLATEC_" & First.Year & "-" & First.Month, "Dienstplan_VELLATEC_" & First.AddMonths(1).Year & "-" & First.AddMonths(1).Month, "ICS_Daten", "Setup_Daten"}, Names)
-            Dim Datum = App.Get(Function(f) CStr(f.DGVPreView.Item(f.PreviewDatum.Index, Thursday).Value))
+            Dim Datum = App.Datum(Thursday)
             ' The period of the entries: start beside "Zeitraum:", end beside the start.
             Dim Dates = App.Entries().Select(Function(e) e.Split("|"c)(1)).OrderBy(Function(d) d).ToList()
             Assert.Equal("Zeitraum:" & vbTab & Dates.First() & vbTab & Dates.Last(), Book(1))
