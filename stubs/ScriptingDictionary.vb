@@ -1,5 +1,6 @@
 ' Stand-in for the COM class Scripting.Dictionary of Windows (scrrun.dll), which CreateObject
 ' cannot make under Mono. Only the members that the program calls, with insertion-ordered keys.
+' An array value is kept as a copy, as COM hands a Variant array over by value.
 Imports System.Collections.Specialized
 Imports System.Runtime.InteropServices
 
@@ -12,7 +13,7 @@ Namespace Global.Scripting
         Private ReadOnly Entries As New OrderedDictionary()
 
         Public Sub Add(Key As Object, Item As Object)
-            Entries.Add(Key, Item)
+            Entries.Add(Key, ByValue(Item))
         End Sub
 
         Public Function Exists(Key As Object) As Boolean
@@ -25,9 +26,14 @@ Namespace Global.Scripting
                 Return Entries(Key)
             End Get
             Set(value As Object)
-                Entries(Key) = value
+                Entries(Key) = ByValue(value)
             End Set
         End Property
+
+        Private Shared Function ByValue(value As Object) As Object
+            If TypeOf value Is Array Then Return CType(value, Array).Clone()
+            Return value
+        End Function
 
         Public Sub Remove(Key As Object)
             If Not Entries.Contains(Key) Then Throw New KeyNotFoundException("Element not found")
