@@ -60,7 +60,7 @@ Partial Public Class FormDienstplanVELLATEC
 
         For i = 0 To DGVDienst.Rows.Count - 1
             If DGVDienst(DienstDienst.Index, i).Value = Dienst Then
-                DGVDienst(DienstDienst.Index, i).Selected = True
+                DGVDienst.CurrentCell = DGVDienst(DienstDienst.Index, i)
                 Exit For
             End If
         Next
@@ -69,7 +69,7 @@ Partial Public Class FormDienstplanVELLATEC
         If newDictNamenPreviewColumn.Exists(Trim(name(0))) Then
             For i = 0 To DGVMPAName.Rows.Count - 1
                 If DGVMPAName(MAName.Index, i).Value = SelectedName Then
-                    DGVMPAName(MAName.Index, i).Selected = True
+                    DGVMPAName.CurrentCell = DGVMPAName(MAName.Index, i)
                     Exit For
                 End If
             Next
@@ -81,7 +81,7 @@ Partial Public Class FormDienstplanVELLATEC
                 DGVZuSchreibendeDienste(DiensteDatum.Index, i).Value = StartDateRange And
                 DGVZuSchreibendeDienste(DiensteDienst.Index, i).Value = Dienst Then
 
-                DGVZuSchreibendeDienste(DiensteName.Index, i).Selected = True
+                DGVZuSchreibendeDienste.CurrentCell = DGVZuSchreibendeDienste(DiensteName.Index, i)
                 Exit For
             End If
         Next
@@ -126,7 +126,7 @@ Partial Public Class FormDienstplanVELLATEC
 
                         ' The matching entry is selected, and the UI updated, before DeleteEntry
                         ' runs.
-                        DGVZuSchreibendeDienste(DiensteName.Index, i).Selected = True
+                        DGVZuSchreibendeDienste.CurrentCell = DGVZuSchreibendeDienste(DiensteName.Index, i)
                         Application.DoEvents()
 
                         Call DeleteEntry()

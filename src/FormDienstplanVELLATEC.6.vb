@@ -41,7 +41,7 @@ Partial Public Class FormDienstplanVELLATEC
                 MA = AllMPA
                 For i = 0 To DGVZuSchreibendeDienste.Rows.Count - 2
                     If DGVZuSchreibendeDienste(DiensteName.Index, i).Value = AllMPA And DGVZuSchreibendeDienste(DiensteDatum.Index, i).Value = DatumString Then
-                        DGVZuSchreibendeDienste(DiensteName.Index, i).Selected = True
+                        DGVZuSchreibendeDienste.CurrentCell = DGVZuSchreibendeDienste(DiensteName.Index, i)
                         DeleteEntry()
                     End If
                 Next

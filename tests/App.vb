@@ -141,14 +141,14 @@ Public NotInheritable Class App
         Raise(find, "OnKeyDown", New KeyEventArgs(keyData))
     End Sub
 
-    ''' <summary>Picks the duty in its grid, selects the preview cells given as (row, column) pairs, and clicks "Füge Dienst hinzu".</summary>
+    ''' <summary>Selects the preview cells given as (row, column) pairs, picks the duty in its grid, and clicks "Füge Dienst hinzu".</summary>
     Public Sub AddDuty(duty As String, ParamArray cells As Integer())
+        If cells.Length > 0 Then SelectPreview(cells) Else [Do](Sub(f) f.DGVPreView.ClearSelection())
         [Do](Sub(f)
                  For Each Row As DataGridViewRow In f.DGVDienst.Rows
                      If CStr(Row.Cells(0).Value) = duty Then f.DGVDienst.CurrentCell = Row.Cells(0)
                  Next
              End Sub)
-        If cells.Length > 0 Then SelectPreview(cells) Else [Do](Sub(f) f.DGVPreView.ClearSelection())
         Click(Function(f) f.ButtonAddDienst)
     End Sub
 

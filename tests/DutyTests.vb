@@ -76,6 +76,11 @@ Public Class DutyTests
             Assert.Equal({Entry("Alle MPA", App.Datum(Tuesday), "Teamsitzung", "07:00", "07:30", "", "Teamsitzung")}, Duties(App))
             Assert.Equal(Color.DeepSkyBlue, App.CellColor(Tuesday, App.Get(Function(f) f.PreviewDatum.Index)))
             Assert.Equal(Color.DeepSkyBlue, App.CellColor(Tuesday, App.Get(Function(f) f.PreviewTag.Index)))
+            ' A second one on that date replaces its all-staff row and no other.
+            Dim Count = App.Entries().Count
+            App.AddDuty("Teamsitzung", Tuesday, App.Get(Function(f) f.PreviewTag.Index))
+            Assert.Equal(Count, App.Entries().Count)
+            Assert.Single(Duties(App))
             App.Do(Sub(f) f.DGVMPAName.CurrentCell = f.DGVMPAName.Item(0, 3))
             App.AddDuty("Büro", Tuesday, App.Column("Sofia R."))
             App.AddDuty("Büro", Tuesday, App.Column("Sofia R."))
@@ -102,10 +107,12 @@ Public Class DutyTests
             App.Do(Sub(f) f.DGVZuSchreibendeDienste.CurrentCell = f.DGVZuSchreibendeDienste.Item(0, Count - 3))
             App.Key(Function(f) f.DGVZuSchreibendeDienste, Keys.Delete)
             Assert.DoesNotContain(App.Entries(), Function(e) e.StartsWith("Petra M."))
-            ' The entry under a selected preview cell, by the Delete key.
+            ' The entry under a selected preview cell, by the Delete key, while a Rapport row is current.
             App.SelectPreview(Wednesday, App.Column("Sofia R."))
+            App.Do(Sub(f) f.DGVZuSchreibendeDienste.CurrentCell = f.DGVZuSchreibendeDienste.Item(0, 0))
             App.Key(Function(f) f.DGVPreView, Keys.Delete)
             Assert.Empty(Duties(App))
+            Assert.Equal(Count - 3, App.Entries().Count)
             Assert.Equal(Color.Empty, App.CellColor(Wednesday, App.Column("Sofia R.")))
         End Using
     End Sub
@@ -142,7 +149,10 @@ Public Class DutyTests
             Dim Wednesday = App.PreviewRowOn(4, 7)
             App.AddDuty("Normal", Wednesday, App.Column("Petra M."))
             ' A click on a preview cell selects its date range in the calendar, the duty, the person and the list row.
-            App.Do(Sub(f) f.DGVZuSchreibendeDienste.ClearSelection())
+            App.Do(Sub(f)
+                       f.DGVZuSchreibendeDienste.ClearSelection()
+                       f.DGVDienst.CurrentCell = f.DGVDienst.Item(0, 0)
+                   End Sub)
             App.SelectPreview(Wednesday, App.Column("Petra M."), Wednesday + 1, App.Column("Petra M."))
             Assert.Equal(CDate(App.Datum(Wednesday)), App.Get(Function(f) f.MonthCalendar1.SelectionRange.Start))
             Assert.Equal(CDate(App.Datum(Wednesday + 1)), App.Get(Function(f) f.MonthCalendar1.SelectionRange.End))
@@ -156,6 +166,10 @@ Public Class DutyTests
             ' A change in the calendar selects the preview rows of its range.
             App.Do(Sub(f) f.MonthCalendar1.SetSelectionRange(CDate(App.Datum(Wednesday + 2)), CDate(App.Datum(Wednesday + 3))))
             Assert.Equal({Wednesday + 2, Wednesday + 3}, App.Get(Function(f) f.DGVPreView.SelectedCells.Cast(Of DataGridViewCell).Select(Function(c) c.RowIndex).OrderBy(Function(r) r).ToArray()))
+            ' The add takes the duty and the person that the preview click highlighted.
+            App.SelectPreview(Wednesday + 1, App.Get(Function(f) f.PreviewTag.Index))
+            App.Click(Function(f) f.ButtonAddDienst)
+            Assert.Contains(Entry("Petra M.", App.Datum(Wednesday + 1), "Normal", "07:30", "17:00"), Duties(App))
         End Using
     End Sub
 End Class
