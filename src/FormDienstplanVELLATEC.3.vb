@@ -119,7 +119,8 @@ Partial Public Class FormDienstplanVELLATEC
             End If
             If Not eventItem.End Is Nothing Then
                 If Not eventItem.End.Date Is Nothing Then
-                    ZeitBisAlt = eventItem.End.Date.ToString
+                    ' Google's whole-day end is the day after the last day (AddToGoogleCalendar adds it).
+                    ZeitBisAlt = DateAdd(DateInterval.Day, -1, DateTime.Parse(eventItem.End.Date)).ToString("yyyy-MM-dd")
                 End If
                 If eventItem.End.DateTime.HasValue Then
                     ZeitBisAlt = eventItem.End.DateTime.Value.ToString("yyyy-MM-dd HH:mm:ss")
