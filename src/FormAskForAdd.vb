@@ -6,6 +6,8 @@ Public Class FormAskForAdd
     Private Sub FormAskForAdd_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         ' Give the Values from the Main Form
+        ' First, as the Standard radio clears the Google boxes when it is set.
+        RadioStandardSettings.Checked = FormDienstplanVELLATEC.CheckBoxStandardSettings.Checked
         CheckBoxAskForAddToGoogle.Checked = FormDienstplanVELLATEC.CheckBoxAskForAddToGoogle.Checked
         CheckBoxAskForDelete.Checked = FormDienstplanVELLATEC.CheckBoxAskForDelete.Checked
         ' Must follow the two lines above: when no-Google is set, it clears both ask boxes again.
