@@ -369,6 +369,7 @@ Partial Public Class FormDienstplanVELLATEC
     Private Sub Form1_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         If CloseProg() = False Then
             e.Cancel = True
+            Exit Sub
         End If
         ' Offered only when AllDiensteWritten is False and ChangeDiensteTable is set. Answering No
         ' deletes the temporary file, so the next start does not offer to read it.
@@ -461,11 +462,8 @@ Partial Public Class FormDienstplanVELLATEC
 
 #Region "Exit-Button"
     Private Sub ButtonExit_Click(sender As Object, e As EventArgs) Handles ButtonExit.Click, ButtonExitSetup.Click
-        If CloseProg() = False Then
-            Exit Sub
-        Else
-            Me.Close()
-        End If
+        ' FormClosing asks CloseProg.
+        Me.Close()
     End Sub
     ''' <summary>
     ''' Returns True when closing may go on. Acknowledge is always True, so each test reads "flag is
