@@ -72,6 +72,7 @@ Public Class SetupTests
             App.Click(Function(f) f.ButtonSaveSetup)
             Assert.Contains("Labor#", File.ReadAllText(Path.Combine(App.SetupPath, "Dienste.ini")))
             Assert.Equal("Salmon", App.Get(Function(f) f.newDictDiensteColor("Labor")))
+            Assert.Equal({"07:00", "16:30", "00:00"}, App.Get(Function(f) {f.newDictDiensteNamen("Früh")(0), f.newDictDiensteNamen("Früh")(1), f.newDictDiensteNamen("Ferien")(0)}))
             ' Reset duties: back to the built-in duties.
             App.Expect(DialogResult.OK)
             App.Click(Function(f) f.ButtonResetDienst)
@@ -108,10 +109,19 @@ Public Class OptionTests
             App.Do(Sub(f)
                        f.CheckBoxAskForAddToGoogle.Checked = True
                        f.CheckBoxNoGoogleAdd.Checked = True
-                       f.CheckBoxAskForAddToICAL.Checked = True
                    End Sub)
             Assert.False(App.Get(Function(f) f.CheckBoxStandardSettings.Checked Or f.CheckBoxAskForAddToGoogle.Checked))
-            ' The dialog takes the options over; then one question per ICS file: only "All" is written.
+            ' The dialog takes no-Google over and its Ok keeps it: the ICS files are written, Google is left alone.
+            App.Expect(DialogResult.OK, Sub(d)
+                                            CType(d, FormAskForAdd).CheckBoxCreatExcel.Checked = False
+                                            CType(d, FormAskForAdd).ButtonOk.PerformClick()
+                                        End Sub)
+            App.Click(Function(f) f.ButtonCreateICS)
+            Assert.True(File.Exists(Path.Combine(App.TempFolder, "ImportToGoogleCalendar_Lena.ics")))
+            Assert.Empty(App.CalendarEvents("Lena K."))
+            File.Delete(Path.Combine(App.TempFolder, "ImportToGoogleCalendar_Lena.ics"))
+            ' Then one question per ICS file: only "All" is written.
+            App.Do(Sub(f) f.CheckBoxAskForAddToICAL.Checked = True)
             App.Expect(DialogResult.OK, Sub(d)
                                             Dim Ask = CType(d, FormAskForAdd)
                                             Assert.True(Ask.CheckBoxNoGoogleAdd.Checked And Ask.RadioAskForAddToICAL.Checked)
@@ -164,15 +174,26 @@ End Class
 Public Class ExitTests
 
     <Fact>
-    Public Sub ExitAsksForUnsavedStaffAndCloses()
+    Public Sub ExitAsksOnceForUnsavedStaffAndACancelledCloseAsksNothingMore()
         Using App = Dienstplan.Tests.App.Start()
+            App.Expect(DialogResult.OK)
+            App.Click(Function(f) f.ButtonSaveDienste)
+            App.Do(Sub(f)
+                       f.ChangeMATable = True
+                       f.ChangeDiensteTable = True
+                   End Sub)
+            ' Cancel keeps the window and the temporary file, with no question about the duties.
+            App.Expect(DialogResult.Cancel)
+            App.Do(Sub(f) f.Close())
+            Assert.True(App.Get(Function(f) f.Visible))
+            Assert.True(File.Exists(Path.Combine(App.SetupPath, "SavedDienste.ini")))
+            ' The button asks once, then the duties question, then the window closes.
             App.Do(Sub(f) f.ChangeMATable = True)
-            ' Asked by the button and again while the window closes.
             App.Expect(DialogResult.OK)
-            App.Expect(DialogResult.OK)
+            App.Expect(DialogResult.Yes)
             App.Click(Function(f) f.ButtonExit)
-            Assert.Contains("Änderungen an den Mitarbeitern nicht gespeichert", App.ShownText)
             Assert.True(App.Ended())
+            Assert.Equal(2, App.Shown.FindAll(Function(s) s.Contains("Änderungen an den Mitarbeitern nicht gespeichert")).Count)
         End Using
     End Sub
 End Class
