@@ -6,7 +6,7 @@ Partial Public Class FormDienstplanVELLATEC
     ' EXPORT Excel
     Private Sub ExportToExcelFile()
         ' Builds the roster workbook: two month sheets, then "ICS_Daten" and "Setup_Daten". It
-        ' shows Excel and saves the file. Sets ExportToExcel only when it reaches the end.
+        ' shows Excel and saves the file. Sets ExportToExcel only when the file is saved.
         Dim szNewBookName As String = ""
         Dim NewSheet As String = ""
         Dim AppExcel = Nothing
@@ -106,7 +106,7 @@ Partial Public Class FormDienstplanVELLATEC
         Dim objSheetActual As Object = objSheet1
 
         For i = 0 To DGVPreView.RowCount - 1
-            If IsCancelPressed() = True Then Exit Sub
+            If IsCancelPressed() = True Then AppExcel.DisplayAlerts = False : AppExcel.Quit() : Exit Sub
 
             ' Percent of rows done, e.g. i = 5 of 11 rows gives 100 * 5 / 10 = 50.
             ProgressBar1.Value = CInt((100 * i) / (DGVPreView.RowCount - 1))
@@ -130,7 +130,7 @@ Partial Public Class FormDienstplanVELLATEC
             ccount = 1
             For col = 0 To DGVPreView.ColumnCount - 1
 
-                If IsCancelPressed() = True Then Exit Sub
+                If IsCancelPressed() = True Then AppExcel.DisplayAlerts = False : AppExcel.Quit() : Exit Sub
 
                 ' Appending "" turns an empty cell (Nothing) into an empty string before it goes
                 ' to Excel.
@@ -138,15 +138,15 @@ Partial Public Class FormDienstplanVELLATEC
 
                 ' Hintergrundfarbe aus dem Eintrag der Zelle nehmen
                 If DGVPreView.Item(col, i).Style.BackColor <> Color.Empty Then
-                    objSheetActual.Cells(rcount, ccount).Interior.Color = DGVPreView.Item(col, i).Style.BackColor
+                    objSheetActual.Cells(rcount, ccount).Interior.Color = ColorTranslator.ToOle(DGVPreView.Item(col, i).Style.BackColor)
                 End If
 
                 ' Hintergrundfarbe der Zeile -> Feiertag oder Wochenende
                 If DGVPreView.Rows(i).DefaultCellStyle.BackColor = Color.LightGray Then
-                    objSheetActual.Cells(rcount, ccount).Interior.Color = Color.LightGray   ' Feiertag
+                    objSheetActual.Cells(rcount, ccount).Interior.Color = ColorTranslator.ToOle(Color.LightGray)   ' Feiertag
                 End If
                 If DGVPreView.Rows(i).DefaultCellStyle.BackColor = Color.NavajoWhite Then
-                    objSheetActual.Cells(rcount, ccount).Interior.Color = Color.NavajoWhite  ' Wochenende
+                    objSheetActual.Cells(rcount, ccount).Interior.Color = ColorTranslator.ToOle(Color.NavajoWhite)  ' Wochenende
                 End If
 
                 If DGVPreView.Item(col, i).Style.BackColor = Color.FromName(newDictDiensteColor("Teamsitzung")) Then
@@ -166,11 +166,11 @@ Partial Public Class FormDienstplanVELLATEC
             ' Für Teamsitzung/ Rapport noch eine extra Spalte einfügen
             If TS Then
                 objSheetActual.Cells(rcount, ccount + 1).Value = "Teamsitzung"
-                objSheetActual.Cells(rcount, ccount + 1).Interior.Color = Color.FromName(newDictDiensteColor("Teamsitzung"))
+                objSheetActual.Cells(rcount, ccount + 1).Interior.Color = ColorTranslator.ToOle(Color.FromName(newDictDiensteColor("Teamsitzung")))
             End If
             If RA Then
                 objSheetActual.Cells(rcount, ccount + 1).Value = "Rapport"
-                objSheetActual.Cells(rcount, ccount + 1).Interior.Color = Color.FromName(newDictDiensteColor("Rapport"))
+                objSheetActual.Cells(rcount, ccount + 1).Interior.Color = ColorTranslator.ToOle(Color.FromName(newDictDiensteColor("Rapport")))
             End If
             rcount = rcount + 1
 
@@ -179,7 +179,7 @@ Partial Public Class FormDienstplanVELLATEC
         ' write the header from Diensteplan-DatagridView
         ccount = DGVPreView.ColumnCount + 2
         Dim newActCol As Object = ccount
-        For col = 0 To DGVPreView.ColumnCount - 1
+        For col = 0 To DGVDienst.ColumnCount - 1
             objSheet1.Cells(2, newActCol).Value = DGVDienst.Columns(col).HeaderText
             objSheet2.Cells(2, newActCol).Value = DGVDienst.Columns(col).HeaderText
             newActCol = newActCol + 1
@@ -190,16 +190,16 @@ Partial Public Class FormDienstplanVELLATEC
         For row = 0 To DGVDienst.Rows.Count - 1
 
             objSheet1.Cells(row + 3, ccount).Value = DGVDienst.Item(DienstDienst.Index, row).Value + ""   ' Vollname
-            objSheet1.Cells(row + 3, ccount).Interior.Color = Color.FromName(newDictDiensteColor(DGVDienst.Item(DienstDienst.Index, row).Value + ""))
+            objSheet1.Cells(row + 3, ccount).Interior.Color = ColorTranslator.ToOle(Color.FromName(newDictDiensteColor(DGVDienst.Item(DienstDienst.Index, row).Value + "")))
             objSheet1.Cells(row + 3, ccount + 1).Value = DGVDienst.Item(DienstStart.Index, row).Value + ""
             objSheet1.Cells(row + 3, ccount + 2).Value = DGVDienst.Item(DienstEnde.Index, row).Value + ""
             objSheet2.Cells(row + 3, ccount).Value = DGVDienst.Item(DienstDienst.Index, row).Value + ""   ' Vollname
-            objSheet2.Cells(row + 3, ccount).Interior.Color = Color.FromName(newDictDiensteColor(DGVDienst.Item(DienstDienst.Index, row).Value + ""))
+            objSheet2.Cells(row + 3, ccount).Interior.Color = ColorTranslator.ToOle(Color.FromName(newDictDiensteColor(DGVDienst.Item(DienstDienst.Index, row).Value + "")))
             objSheet2.Cells(row + 3, ccount + 1).Value = DGVDienst.Item(DienstStart.Index, row).Value + ""
             objSheet2.Cells(row + 3, ccount + 2).Value = DGVDienst.Item(DienstEnde.Index, row).Value + ""
         Next
 
-        If IsCancelPressed() = True Then Exit Sub
+        If IsCancelPressed() = True Then AppExcel.DisplayAlerts = False : AppExcel.Quit() : Exit Sub
 
         ' AutoFilter() toggles the filter, so it is cleared first to make sure the call switches
         ' it on.
@@ -248,7 +248,7 @@ Partial Public Class FormDienstplanVELLATEC
             rcount = 0
             For col = 0 To DGVZuSchreibendeDienste.ColumnCount - 1
 
-                If IsCancelPressed() = True Then Exit Sub
+                If IsCancelPressed() = True Then AppExcel.DisplayAlerts = False : AppExcel.Quit() : Exit Sub
 
                 rcount = rcount + 1
 
@@ -260,7 +260,7 @@ Partial Public Class FormDienstplanVELLATEC
                 ' Nothing compares as Color.Empty, so only rows with an explicit colour get
                 ' filled.
                 If Not DGVZuSchreibendeDienste.Rows(row).DefaultCellStyle.BackColor = Nothing Then
-                    obj1.Cells(row + 2, rcount).Interior.Color = DGVZuSchreibendeDienste.Rows(row).DefaultCellStyle.BackColor
+                    obj1.Cells(row + 2, rcount).Interior.Color = ColorTranslator.ToOle(DGVZuSchreibendeDienste.Rows(row).DefaultCellStyle.BackColor)
                 End If
             Next
         Next
@@ -293,7 +293,7 @@ Partial Public Class FormDienstplanVELLATEC
             rcount = 0
             For col = 0 To DGVSetupMA.ColumnCount - 1
 
-                If IsCancelPressed() = True Then Exit Sub
+                If IsCancelPressed() = True Then AppExcel.DisplayAlerts = False : AppExcel.Quit() : Exit Sub
                 rcount = rcount + 1
 
                 ' Mo to Fr are taken as contiguous checkbox columns. EditedFormattedValue also
@@ -308,12 +308,12 @@ Partial Public Class FormDienstplanVELLATEC
             Next
         Next
 
-        If IsCancelPressed() = True Then Exit Sub
+        If IsCancelPressed() = True Then AppExcel.DisplayAlerts = False : AppExcel.Quit() : Exit Sub
 
-        obj2.Range("A1:Z" & DGVZuSchreibendeDienste.RowCount + 2).HorizontalAlignment = 2
-        obj2.Range("A1:Z" & DGVZuSchreibendeDienste.RowCount + 2).VerticalAlignment = 2
+        obj2.Range("A1:Z" & DGVSetupMA.RowCount + 2).HorizontalAlignment = 2
+        obj2.Range("A1:Z" & DGVSetupMA.RowCount + 2).VerticalAlignment = 2
         ' Spalten auf auto fit setzen
-        obj2.Range("A1:Z" & DGVZuSchreibendeDienste.RowCount + 2).EntireColumn.AutoFit()
+        obj2.Range("A1:Z" & DGVSetupMA.RowCount + 2).EntireColumn.AutoFit()
 
         ' move sheet
         AppExcel.ActiveWorkbook.Worksheets("Setup_Daten").Move(After:=AppExcel.ActiveWorkbook.Worksheets("ICS_Daten"))
@@ -338,7 +338,7 @@ Partial Public Class FormDienstplanVELLATEC
         ExcelAppFile = ExcelAppPath + "Dienstplan_VELLATEC_" + Date.Now.ToString("yyyy-MM-dd") + ".xlsx"
         AppExcel.ActiveWorkbook.SaveAs(ExcelAppFile)
 
-        ExportToExcel = True
+        If Err.Number = 0 Then ExportToExcel = True
         Waiting(False)
 
     End Sub

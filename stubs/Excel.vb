@@ -12,6 +12,11 @@ Namespace Global.Excel
         Public ActiveWorkbook As Workbook
         Public Visible As Boolean
         Public DisplayAlerts As Boolean
+
+        ''' <summary>Ends Excel: an unsaved workbook is dropped.</summary>
+        Public Sub Quit()
+            ActiveWorkbook = Nothing
+        End Sub
     End Class
 
     Public Class Workbooks
