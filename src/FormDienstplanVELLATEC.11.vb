@@ -47,6 +47,12 @@ Partial Public Class FormDienstplanVELLATEC
         Application.DoEvents()
         On Error Resume Next
         Dim calendars As IList(Of Data.CalendarListEntry) = service.CalendarList.List().Execute().Items
+        If Err.Number <> 0 Then
+            Waiting(False)
+            ToolStripStatusLabel1.Text = "Google Kalender nicht gelesen: " + Err.Description
+            ToolStripStatusLabel1.BackColor = Color.Bisque
+            Exit Sub
+        End If
 
         For Each calendar As Data.CalendarListEntry In calendars     'Google FindEvent
             If newDictGoogleCalID.Exists(calendar.Summary) Then           'exists
@@ -64,10 +70,10 @@ Partial Public Class FormDienstplanVELLATEC
                             ToolStripStatusLabel1.BackColor = Color.Yellow
                             AddToDebugWindow(ToolStripStatusLabel1.Text)
                             IsCanceled = True
-                        ' Cancel leaves at once, so ReadGoogleCalendar and Waiting(False) below
-                        ' are not run.
+                        ' Cancel leaves at once, so ReadGoogleCalendar below is not run.
                         Case System.Windows.Forms.DialogResult.Cancel
                             IsCanceled = True
+                            Waiting(False)
                             Exit Sub
                         Case Else
                             'Nix
@@ -78,6 +84,7 @@ Partial Public Class FormDienstplanVELLATEC
 
                     Dim request As EventsResource.ListRequest = service.Events.List(calendar.Id)
 
+                    Err.Clear()
                     Dim MyStr() As String = Split(DGVPreView.Item(PreviewDatum.Index, 0).Value, "/")
                     ' Preview dates must be "yyyy/MM/dd". Row 0 is used as the start of the window
                     ' and the last row as the end, so the window runs from 01:00 on the first day
@@ -85,6 +92,12 @@ Partial Public Class FormDienstplanVELLATEC
                     request.TimeMin = New DateTime(MyStr(0), MyStr(1), MyStr(2), 1, 0, 0)
                     MyStr = Split(DGVPreView.Item(PreviewDatum.Index, DGVPreView.Rows.Count - 1).Value, "/")
                     request.TimeMax = New DateTime(MyStr(0), MyStr(1), MyStr(2), 23, 0, 0)
+                    ' Without the whole window the request would list events outside the preview, so
+                    ' nothing is deleted from this calendar.
+                    If Err.Number <> 0 Then
+                        AddToDebugWindow("ERROR: Zeitraum der Vorschau nicht lesbar, nichts gelöscht: " & calendar.Summary & " " & Err.Description)
+                        Continue For
+                    End If
                     ProgressBar1.Value = 0
                     Dim aktiv As Integer = 0
                     Dim total As Integer = CInt(request.Execute.Items.Count)
@@ -218,8 +231,9 @@ Partial Public Class FormDienstplanVELLATEC
                 Application.DoEvents()
             Next
             If retryBack = True Then
-                GoogleError += "ERROR: " + Err.Number.ToString + " " + Err.Description + " Error Add Google Event for """ + CalendarName + """" + " Start: """ + StartDat.ToString + """" + " Ende: """ + EndDate.ToString + """" + " Header """ + HeaderText + """" + " Desc """ + DescText + """" + vbCrLf
-                AddToDebugWindow(GoogleError)
+                Dim InsertError As String = "ERROR: " + Err.Number.ToString + " " + Err.Description + " Error Add Google Event for """ + CalendarName + """" + " Start: """ + StartDat.ToString + """" + " Ende: """ + EndDate.ToString + """" + " Header """ + HeaderText + """" + " Desc """ + DescText + """" + vbCrLf
+                GoogleError += InsertError
+                AddToDebugWindow(InsertError)
 
                 ' After the user confirms with OK, no further message boxes appear. Errors are
                 ' still collected in GoogleError and written to the debug tab.

@@ -46,11 +46,27 @@ Public Class StartTests
             Assert.Single(App.CalendarEvents("Lena K."))
             App.Click(Function(f) f.ButtonRefreshGoogleEntries)
             Assert.Contains("Lena K." & vbTab & " Früh", App.Get(Function(f) f.FoundedGoogleEntries))
+            ' Asked per calendar, Cancel keeps the entries and leaves the window ready.
+            App.Do(Sub(f) f.CheckBoxAskForDelete.Checked = True)
+            App.Expect(DialogResult.Yes)
+            App.Expect(DialogResult.Cancel)
+            App.Click(Function(f) f.ButtonGoogleDelete)
+            Assert.Single(App.CalendarEvents("Lena K."))
+            Assert.True(App.Get(Function(f) f.DGVPreView.Visible))
+            App.Do(Sub(f) f.CheckBoxAskForDelete.Checked = False)
             App.Expect(DialogResult.Yes)
             App.Click(Function(f) f.ButtonGoogleDelete)
             Assert.Contains("Lena K." & vbTab & " Früh", App.ShownText)
             Assert.Empty(App.CalendarEvents("Lena K."))
             Assert.Equal(False, App.Get(Function(f) f.FoundGoogleEntries))
+            ' A pasted date in another form ends the preview: without its window nothing is deleted.
+            Dim Later = CDate(Datum).AddMonths(3).AddHours(7)
+            App.AddCalendarEvent("Lena K.", "Lena K. Früh", App.Time(Later), App.Time(Later.AddHours(9)))
+            App.Do(Sub(f) Clipboard.SetText(String.Join(vbTab, "Lena K.", CDate(Datum).ToString("d.M.yyyy"), "Früh", "07:00", "16:30", "", "")))
+            App.Key(Function(f) f.DGVZuSchreibendeDienste, Keys.Control Or Keys.V)
+            App.Expect(DialogResult.Yes)
+            App.Click(Function(f) f.ButtonGoogleDelete)
+            Assert.Single(App.CalendarEvents("Lena K."))
         End Using
     End Sub
 End Class
