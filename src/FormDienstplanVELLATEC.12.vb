@@ -38,6 +38,8 @@ Partial Public Class FormDienstplanVELLATEC
         If DGVPreView.SelectedCells.Count > 1 Then
             For i = 0 To DGVPreView.SelectedCells.Count - 1
                 StartDate = DGVPreView(PreviewDatum.Index, DGVPreView.SelectedCells(i).RowIndex).Value
+                ' A failing If would run its body, so a row without a date is passed over here.
+                If Not IsDate(StartDate) Then Continue For
                 If CDate(StartDateRange) > CDate(StartDate) Then
                     StartDateRange = StartDate
                 End If
@@ -309,9 +311,11 @@ Partial Public Class FormDienstplanVELLATEC
                 item = Split(lines(File), vbTab)
 
                 ' A row is added only when the line has at least as many fields as there are
-                ' columns. Fields beyond the last column are dropped.
+                ' columns; a shorter line is passed over. Fields beyond the last column are dropped.
                 If UBound(item) >= DGVZuSchreibendeDienste.Columns.Count - 1 Then
                     DGVZuSchreibendeDienste.Rows.Add("")
+                Else
+                    Continue For
                 End If
 
                 For x = 0 To UBound(item)
@@ -346,7 +350,7 @@ Partial Public Class FormDienstplanVELLATEC
                     CheckPreViewExist(Datum, DienstEnde, Dienst, DienstName, Bemerkung, False)
                 End If
 
-                ' The row index advances for every line, even one that was skipped.
+                ' The row index advances for every added row.
                 iRow = iRow + 1
 
             Next File

@@ -135,7 +135,8 @@ Public Class DutyTests
             Dim Before = App.Entries()
             Dim Thursday = App.PreviewRowOn(5, 7)
             Dim Lines = {Entry("Lena K.", App.Datum(Thursday), "Spät", "08:00", "17:30"), Entry("Petra M.", App.Datum(Thursday), "Früh", "07:00", "16:30")}
-            App.Do(Sub(f) Clipboard.SetText(String.Join(vbCrLf, Lines).Replace("|", vbTab) & vbCrLf))
+            ' A line with too few fields between them is passed over.
+            App.Do(Sub(f) Clipboard.SetText(String.Join(vbCrLf, Lines(0), "Sofia R.|" & App.Datum(Thursday) & "|Früh", Lines(1)).Replace("|", vbTab) & vbCrLf))
             App.Key(Function(f) f.DGVZuSchreibendeDienste, Keys.Control Or Keys.V)
             Assert.Equal(Before.Concat(Lines), App.Entries())
             Assert.Equal("Lena K.", Cell(App, Thursday, App.Get(Function(f) f.PreviewSpaet.Index)))
