@@ -40,8 +40,7 @@ Partial Public Class FormDienstplanVELLATEC
                     DGVZuSchreibendeDienste.Item(DiensteStart.Index, i).Value = Start
                     DGVZuSchreibendeDienste.Item(DiensteEnde.Index, i).Value = Ende
                     DGVZuSchreibendeDienste.Item(DiensteDatumEnde.Index, i).Value = DateSelectEnd
-                    ' Overwriting clears the remark instead of taking Description.
-                    DGVZuSchreibendeDienste.Item(DiensteBemerkung.Index, i).Value = ""
+                    DGVZuSchreibendeDienste.Item(DiensteBemerkung.Index, i).Value = Description
                     SetDGVRowColor(Dienst, DGVZuSchreibendeDienste, True, 0, i)
                     CheckPreViewExist(DateSelect, DateSelectEnd, Dienst, SelectedName, Description, False)
                     Exit Sub
@@ -91,20 +90,20 @@ Partial Public Class FormDienstplanVELLATEC
 
     ''' <summary>
     ''' Order matters: "Name / " goes first, then " / Name", then the bare name. Example: removing B
-    ''' from "A / B / C" gives "A / C".
+    ''' from "A / B / C" gives "A / C". Only whole names match, so removing "Anna" leaves "Anna B.".
     ''' </summary>
     Private Sub RemoveNameFromPreviev(ByRef UsedNames As String, ByVal SelectedName As String)
 
-        If UsedNames.Contains(SelectedName + " / ") = True Then
-            UsedNames = Replace(UsedNames, SelectedName + " / ", "")
+        If (" / " + UsedNames).Contains(" / " + SelectedName + " / ") = True Then
+            UsedNames = Mid(Replace(" / " + UsedNames, " / " + SelectedName + " / ", " / "), 4)
         End If
 
-        If UsedNames.Contains(" / " + SelectedName) = True Then
-            UsedNames = Replace(UsedNames, " / " + SelectedName, "")
+        If UsedNames.EndsWith(" / " + SelectedName) = True Then
+            UsedNames = Strings.Left(UsedNames, Len(UsedNames) - Len(" / " + SelectedName))
         End If
 
-        If UsedNames.Contains(SelectedName) = True Then
-            UsedNames = Replace(UsedNames, SelectedName, "")
+        If UsedNames = SelectedName Then
+            UsedNames = ""
         End If
 
     End Sub

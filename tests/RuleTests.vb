@@ -34,6 +34,22 @@ Public Class RuleTests
     End Sub
 
     <Fact>
+    Public Sub NameThatBeginsAnotherIsAddedAndRemovedWhole()
+        App.Clean()
+        WriteSetup("Mitarbeiter.ini", "Header", StaffColumns, "Anna B.##True#True#True#True#True#C:\Temp\AnnaB.ics##", "Anna##True#True#True#True#True#C:\Temp\Anna.ics##")
+        Using App As New App()
+            Dim Wednesday = App.PreviewRowOn(4, 7)
+            App.AddDuty("Früh", Wednesday, App.Column("Anna B."))
+            App.AddDuty("Früh", Wednesday, App.Column("Anna"))
+            Dim Frueh = Function() App.Get(Function(f) f.DGVPreView.Item(f.PreviewFrueh.Index, Wednesday).Value)
+            Assert.Equal("Anna B. / Anna", Frueh())
+            App.Do(Sub(f) f.DGVZuSchreibendeDienste.CurrentCell = f.DGVZuSchreibendeDienste.Item(0, f.DGVZuSchreibendeDienste.Rows.Count - 2))
+            App.Click(Function(f) f.ButtonDelSelDienst)
+            Assert.Equal("Anna B.", Frueh())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SetupFilesWithoutHeaderAreSetAsideForTheBuiltInSetup()
         App.Clean()
         WriteSetup("Mitarbeiter.ini", "Name#", "Max M.#")
