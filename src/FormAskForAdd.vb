@@ -13,6 +13,9 @@ Public Class FormAskForAdd
         ' Must follow the two lines above: when no-Google is set, it clears both ask boxes again.
         CheckBoxNoGoogleAdd.Checked = FormDienstplanVELLATEC.CheckBoxNoGoogleAdd.Checked
         RadioAskForAddToICAL.Checked = FormDienstplanVELLATEC.CheckBoxAskForAddToICAL.Checked
+        ' Setting Checked raises no event when the radio is already set, so the direct call still
+        ' clears and locks the Google boxes for Standard.
+        RadioStandardSettings_CheckedChanged(sender, e)
 
     End Sub
 

@@ -276,9 +276,13 @@ Partial Public Class FormDienstplanVELLATEC
             Else
                 DGVSetupDienst.Rows(iRow).DefaultCellStyle.BackColor = System.Drawing.Color.FromName(DGVSetupDienst(DGVSetupDiensteFarbe.Index, iRow).Value)
             End If
-            ' A name already loaded marks the row red and disables saving until the name no longer
-            ' collides.
-            If newDictDiensteNamen.Exists(DGVSetupDienst(DGVSetupDiensteDienst.Index, iRow).Value + "") Then
+            ' A name that another row holds marks the row red and disables saving until the name no
+            ' longer collides. The row's own loaded name does not count.
+            Dim Doppelt As Boolean = False
+            For r = 0 To DGVSetupDienst.Rows.Count - 2
+                If r <> iRow And DGVSetupDienst(DGVSetupDiensteDienst.Index, r).Value + "" = DGVSetupDienst(DGVSetupDiensteDienst.Index, iRow).Value + "" Then Doppelt = True
+            Next
+            If Doppelt Then
                 DGVSetupDienst.Rows(iRow).DefaultCellStyle.BackColor = System.Drawing.Color.Red
                 DGVSetupDienst.Rows(iRow).DefaultCellStyle.ForeColor = System.Drawing.Color.White
                 ButtonSaveSetup.Enabled = False
@@ -380,7 +384,7 @@ Partial Public Class FormDienstplanVELLATEC
 
         ' wenn auf einer xBoxCheckTextCell angeklickt (checkBox angeklickt) wird muß umgefärbt werden:
         On Error Resume Next
-        If iColumn >= DGVSetupMo.Index Or iColumn <= DGVSetupFr.Index Then
+        If iColumn >= DGVSetupMo.Index And iColumn <= DGVSetupFr.Index Then
             If Convert.ToBoolean(DGVSetupMA(iColumn, iRow).EditedFormattedValue) Then
                 DGVSetupMA(iColumn, iRow).Style.BackColor = System.Drawing.Color.Empty
             Else

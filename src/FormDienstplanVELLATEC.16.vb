@@ -13,10 +13,9 @@ Partial Public Class FormDienstplanVELLATEC
         ' From here on, any runtime error skips to the next statement, so a failing lookup or cell
         ' read does not stop the handler.
         On Error Resume Next
-        ' Only an edit in the row at Rows.Count - 2 is checked or marked as a change. With the
-        ' grid's new-row line shown, that is the last data row; edits in other rows do nothing
-        ' here.
-        If currow = DGVSetupMA.Rows.Count - 2 Then
+        ' An edit in any data row up to Rows.Count - 2 is checked and marked as a change. With the
+        ' grid's new-row line shown, that is the last data row.
+        If currow <= DGVSetupMA.Rows.Count - 2 Then
             If curCol = DGVColSetUpName.Index Then
                 ' Appending "" turns an empty cell value into "", so the comparisons below get a
                 ' string.
@@ -61,7 +60,7 @@ Partial Public Class FormDienstplanVELLATEC
     End Sub
 
     Private Sub ButtonResetGoogleLink_Click(sender As Object, e As EventArgs) Handles ButtonResetGoogleLink.Click ' Google Link wieder herstellen
-        If MsgBox("Möchtest Du Wirklich den Link zum Google-Kalender zurücksetzen?", vbQuestion + vbOKCancel + vbCritical) <> vbCancel Then
+        If MsgBox("Möchtest Du Wirklich den Link zum Google-Kalender zurücksetzen?", vbOKCancel + vbCritical) <> vbCancel Then
             If RichTextBoxGoogleLink.Text <> GoogleCalMIDEZOLink Then
                 RichTextBoxGoogleLink.Text = GoogleCalMIDEZOLink
                 SetupChanged(ChangeGoogleLink, "Setup geändert. Bitte speichern.")
@@ -199,6 +198,7 @@ Partial Public Class FormDienstplanVELLATEC
     End Sub
 
     Private Sub CheckBoxAskForDelete_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBoxAskForDelete.CheckedChanged
+        If CheckBoxAskForDelete.Checked Then CheckBoxStandardSettings.Checked = 0
         IsStandardChecked()
     End Sub
 

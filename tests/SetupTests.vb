@@ -37,6 +37,11 @@ Public Class SetupTests
                 Assert.True(File.Exists(Path.Combine(App.SetupPath, Name & ".bak_" & Today)), Name)
             Next
             Assert.False(App.Get(Function(f) f.ChangeMATable))
+            ' An edit in a row above the last is marked and checked too.
+            App.EditCell(Function(f) f.DGVSetupMA, 1, 1, "petra@praxis.example")
+            Assert.True(App.Get(Function(f) f.ChangeMATable))
+            App.EditCell(Function(f) f.DGVSetupMA, 0, 1, "Lena K.")
+            Assert.Equal(Color.Red, App.Get(Function(f) f.DGVSetupMA.Rows(1).DefaultCellStyle.BackColor))
             ' The Delete key takes a person out of the lists before the grid removes the row.
             App.Do(Sub(f) f.DGVSetupMA.CurrentCell = f.DGVSetupMA.Item(0, 4))
             App.Key(Function(f) f.DGVSetupMA, Keys.Delete)
@@ -53,6 +58,9 @@ Public Class SetupTests
     Public Sub DutyEditsSnapTheColourRefuseDuplicatesAndProtectFixedDuties()
         Using App = Dienstplan.Tests.App.Start()
             Dim NewRow = App.Get(Function(f) f.DGVSetupDienst.Rows.Count - 1)
+            ' An edit of the last loaded duty is no duplicate of itself.
+            App.EditCell(Function(f) f.DGVSetupDienst, 1, NewRow - 1, "07:45")
+            Assert.True(App.Get(Function(f) f.ButtonSaveSetup.Enabled))
             App.Expect(DialogResult.OK, Sub(d) App.Form.ColorDialog1.Color = Color.FromArgb(250, 130, 115))
             App.EditCell(Function(f) f.DGVSetupDienst, 0, NewRow, "Labor")
             Assert.Equal("Salmon", App.Get(Function(f) f.DGVSetupDienst.Item(f.DGVSetupDiensteFarbe.Index, NewRow).Value))
