@@ -139,9 +139,9 @@ Partial Public Class FormDienstplanVELLATEC
                         WholeDay = True
                     Else
                         iCAL += "DTSTART:" + IcalDatumGoogle + "T" + StartZeit + vbCrLf
-                        ' Timed entries end on the start date in the file, but Google still gets
-                        ' the end-date column.
-                        iCAL += "DTEND:" + IcalDatumGoogle + "T" + EndZeit + vbCrLf
+                        ' Timed entries end on the start date in the file, or on the next day when
+                        ' the end time is earlier, but Google still gets the end-date column.
+                        iCAL += "DTEND:" + If(EndZeit < StartZeit, Format(DateAdd(DateInterval.Day, 1, CDate(IcalDatumTemp)), "yyyyMMdd"), IcalDatumGoogle) + "T" + EndZeit + vbCrLf
 
                         Dim StartTimeTemp = DGVZuSchreibendeDienste(DiensteStart.Index, i).Value
                         Dim endTimeTemp = DGVZuSchreibendeDienste(DiensteEnde.Index, i).Value
@@ -149,6 +149,7 @@ Partial Public Class FormDienstplanVELLATEC
                         StartTimeTemp = CheckSetDateTime(StartTimeTemp, ":", True, 2)
                         endTimeTemp = CheckSetDateTime(endTimeTemp, ":", True, 2)
 
+                        If EndZeit < StartZeit And GooDatumEnde = GooDatum Then GooDatumEnde = Format(DateAdd(DateInterval.Day, 1, CDate(IcalDatumTemp)), "yyyy-MM-dd")
                         GooDatum += "T" + StartTimeTemp
                         GooDatumEnde += "T" + endTimeTemp
 
@@ -249,15 +250,15 @@ Partial Public Class FormDienstplanVELLATEC
                             iCALSpecial += "DTSTART:" + IcalDatumGoogle + IcalDatumZeitStart + vbCrLf
                             iCALSpecial += "DTEND:" + IcalDatumGoogle + IcalDatumZeitEnde + vbCrLf
 
-                            iCALSpecial += "DTSTAMP:" + Format(Now(), "yyyyMMdd") + "T" + Format(Now(), "hhmmss") + "Z" + vbCrLf
-                            iCALSpecial += "LAST-MODIFIED:" + Format(Now(), "yyyyMMdd") + "T" + Format(Now(), "hhmmss") + "Z" + vbCrLf
+                            iCALSpecial += "DTSTAMP:" + Format(Now.ToUniversalTime(), "yyyyMMdd") + "T" + Format(Now.ToUniversalTime(), "HHmmss") + "Z" + vbCrLf
+                            iCALSpecial += "LAST-MODIFIED:" + Format(Now.ToUniversalTime(), "yyyyMMdd") + "T" + Format(Now.ToUniversalTime(), "HHmmss") + "Z" + vbCrLf
 
                             iCALSpecial += "END:VEVENT" + vbCrLf
                         End If
                     End If
                     ' Written after the fixed-shift block, but still inside this row's VEVENT.
-                    iCAL += "DTSTAMP:" + Format(Now(), "yyyyMMdd") + "T" + Format(Now(), "hhmmss") + "Z" + vbCrLf
-                    iCAL += "LAST-MODIFIED:" + Format(Now(), "yyyyMMdd") + "T" + Format(Now(), "hhmmss") + "Z" + vbCrLf
+                    iCAL += "DTSTAMP:" + Format(Now.ToUniversalTime(), "yyyyMMdd") + "T" + Format(Now.ToUniversalTime(), "HHmmss") + "Z" + vbCrLf
+                    iCAL += "LAST-MODIFIED:" + Format(Now.ToUniversalTime(), "yyyyMMdd") + "T" + Format(Now.ToUniversalTime(), "HHmmss") + "Z" + vbCrLf
 
                     iCAL += "END:VEVENT" + vbCrLf
                 End If
@@ -269,18 +270,15 @@ Partial Public Class FormDienstplanVELLATEC
         iCALSpecial += "END:VCALENDAR" + vbCrLf
         iCAL += "END:VCALENDAR" + vbCrLf
 
-        ' This stays in effect to the end of the sub, so failures while mailing or writing the
-        ' second file raise no error.
+        ' This stays in effect to the end of the sub, so failures while mailing raise no error, and
+        ' a failed write is reported below.
         On Error Resume Next
         My.Computer.FileSystem.WriteAllText(ICAL_MPA_DateiName, iCAL, False)
-        ' Only the write of the main file is reported.
+        ' A file that could not be written is reported and not mailed.
         If Err.Number <> 0 Then
             MsgBox("Konnte Datei nicht Schreiben." + vbNewLine + vbNewLine + Err.Description, vbExclamation)
-        End If
-
-        ' Mail to
-
-        If newDictNameMailTo.Exists(ICAL_MPA_Name) Then
+            ' Mail to
+        ElseIf newDictNameMailTo.Exists(ICAL_MPA_Name) Then
             If Len(newDictNameMailTo.Item(ICAL_MPA_Name)) > 0 Then
                 CreateMailCorrespondingPartner(newDictNameMailTo.Item(ICAL_MPA_Name), ICAL_MPA_DateiName, ICAL_MPA_Name)
             End If
@@ -294,7 +292,9 @@ Partial Public Class FormDienstplanVELLATEC
         If WriteSpecial Then
             My.Computer.FileSystem.WriteAllText(ICAL_MPA_DateiNameSpecial, iCALSpecial, False)
 
-            If VariablenSpecial(10) IsNot Nothing Then
+            If Err.Number <> 0 Then
+                MsgBox("Konnte Datei nicht Schreiben." + vbNewLine + vbNewLine + Err.Description, vbExclamation)
+            ElseIf VariablenSpecial(10) IsNot Nothing Then
                 If Len(VariablenSpecial(10)) > 0 Then
                     CreateMailCorrespondingPartner(VariablenSpecial(10), ICAL_MPA_DateiNameSpecial, "nothing")
                 End If
