@@ -64,8 +64,8 @@ Partial Public Class FormDienstplanVELLATEC
 
             For Zeile As Integer = 0 To DGVPreView.Rows.Count - 1
                 ' For example, with 31 rows row 15 gives 100 * 15 / 30 = 50, and the last row
-                ' gives 100.
-                ProgressBar1.Value = 100 * Zeile / (DGVPreView.Rows.Count - 1)
+                ' gives 100. A single row would divide by zero.
+                If DGVPreView.Rows.Count > 1 Then ProgressBar1.Value = 100 * Zeile / (DGVPreView.Rows.Count - 1)
                 For Spalte As Integer = 0 To DGVPreView.ColumnCount - 1
                     ' Only the name columns right of PreviewDatum are emptied; Tag and Datum keep
                     ' their text.

@@ -444,7 +444,7 @@ Partial Public Class FormDienstplanVELLATEC
                     Else
                         ' The "- " prefix check keeps each unknown name once in the list, however
                         ' many lines carry it.
-                        If Not TextText.Contains("- " + Values(0)) Then TextText += "- " + Values(0) + vbNewLine
+                        If Not TextText.Contains("- " + Values(0) + vbNewLine) Then TextText += "- " + Values(0) + vbNewLine
                     End If
                 End If
             End If

@@ -11,6 +11,8 @@ Partial Public Class FormDienstplanVELLATEC
         Dim CSBFound As Boolean = False
         Call newDictGoogleCalID.RemoveAll
         DGVGoogleCal.Rows.Clear()
+        ' The red status of an earlier run must not hide this run's result.
+        ToolStripStatusLabelAllMPA.BackColor = Color.Empty
 
         AddToDebugWindow("Lists of calendars:")
         For Each calendarListEntry In list
