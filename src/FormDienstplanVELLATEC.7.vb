@@ -90,20 +90,22 @@ Partial Public Class FormDienstplanVELLATEC
 
     ''' <summary>
     ''' Order matters: "Name / " goes first, then " / Name", then the bare name. Example: removing B
-    ''' from "A / B / C" gives "A / C". Only whole names match, so removing "Anna" leaves "Anna B.".
+    ''' from "A / B / C" gives "A / C". A name counts only as a whole item, between the start or
+    ''' end and " / " or ",", so removing "Anna" leaves "Anna B.".
     ''' </summary>
     Private Sub RemoveNameFromPreviev(ByRef UsedNames As String, ByVal SelectedName As String)
+        Dim Name As String = "(?<=^| / |,)" + System.Text.RegularExpressions.Regex.Escape(SelectedName) + "(?=$| / |,)"
 
-        If (" / " + UsedNames).Contains(" / " + SelectedName + " / ") = True Then
-            UsedNames = Mid(Replace(" / " + UsedNames, " / " + SelectedName + " / ", " / "), 4)
+        If System.Text.RegularExpressions.Regex.IsMatch(UsedNames, Name + " / ") = True Then
+            UsedNames = System.Text.RegularExpressions.Regex.Replace(UsedNames, Name + " / ", "")
         End If
 
-        If UsedNames.EndsWith(" / " + SelectedName) = True Then
-            UsedNames = Strings.Left(UsedNames, Len(UsedNames) - Len(" / " + SelectedName))
+        If System.Text.RegularExpressions.Regex.IsMatch(UsedNames, " / " + Name) = True Then
+            UsedNames = System.Text.RegularExpressions.Regex.Replace(UsedNames, " / " + Name, "")
         End If
 
-        If UsedNames = SelectedName Then
-            UsedNames = ""
+        If System.Text.RegularExpressions.Regex.IsMatch(UsedNames, Name) = True Then
+            UsedNames = System.Text.RegularExpressions.Regex.Replace(UsedNames, Name, "")
         End If
 
     End Sub
