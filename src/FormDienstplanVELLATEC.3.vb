@@ -204,6 +204,11 @@ Partial Public Class FormDienstplanVELLATEC
                             End If
                         Next
                     End If
+                    ' An entry that the list holds already, such as the weekly Rapport of the
+                    ' rebuilt preview, is not added a second time.
+                    For r As Integer = 0 To DGVZuSchreibendeDienste.Rows.Count - 2
+                        If DGVZuSchreibendeDienste(DiensteName.Index, r).Value = MPAName1 And DGVZuSchreibendeDienste(DiensteDatum.Index, r).Value = ZeitVon1 And DGVZuSchreibendeDienste(DiensteDienst.Index, r).Value = SpecialDienste Then addSpecial = False
+                    Next
                     If addSpecial = True Then
                         DGVZuSchreibendeDienste.Rows.Add(MPAName1, ZeitVon1, SpecialDienste, startTimeString1, endTimeString1, ZeitBis1, GoogleDescription)
                         SetDGVRowColor(SpecialDienste, DGVZuSchreibendeDienste, True, 0, DGVZuSchreibendeDienste.Rows.Count - 2)

@@ -22,6 +22,8 @@ Public Class GoogleTests
             ' A whole-day entry comes back with its own last day, a one-day one with none.
             Assert.Contains("Petra M.|" & Datum & "|Ferien|00:00|00:00|" & Last & "|", App.Entries())
             Assert.Contains("Sofia R.|" & Datum & "|Ferien|00:00|00:00||", App.Entries())
+            ' The weekly Rapport that the rebuilt preview adds is not read in a second time.
+            Assert.Equal(App.Entries().Distinct(), App.Entries())
             Assert.Equal("Lena K.", App.Get(Function(f) f.DGVPreView.Item(f.PreviewFrueh.Index, App.PreviewRow(Datum)).Value))
         End Using
     End Sub
