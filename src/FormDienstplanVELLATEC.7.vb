@@ -94,18 +94,18 @@ Partial Public Class FormDienstplanVELLATEC
     ''' end and " / " or ",", so removing "Anna" leaves "Anna B.".
     ''' </summary>
     Private Sub RemoveNameFromPreviev(ByRef UsedNames As String, ByVal SelectedName As String)
-        Dim Name As String = "(?<=^| / |,)" + System.Text.RegularExpressions.Regex.Escape(SelectedName) + "(?=$| / |,)"
+        Dim Name As String = "(?<=^| / |,)" + Regex.Escape(SelectedName) + "(?=$| / |,)"
 
-        If System.Text.RegularExpressions.Regex.IsMatch(UsedNames, Name + " / ") = True Then
-            UsedNames = System.Text.RegularExpressions.Regex.Replace(UsedNames, Name + " / ", "")
+        If Regex.IsMatch(UsedNames, Name + " / ") = True Then
+            UsedNames = Regex.Replace(UsedNames, Name + " / ", "")
         End If
 
-        If System.Text.RegularExpressions.Regex.IsMatch(UsedNames, " / " + Name) = True Then
-            UsedNames = System.Text.RegularExpressions.Regex.Replace(UsedNames, " / " + Name, "")
+        If Regex.IsMatch(UsedNames, " / " + Name) = True Then
+            UsedNames = Regex.Replace(UsedNames, " / " + Name, "")
         End If
 
-        If System.Text.RegularExpressions.Regex.IsMatch(UsedNames, Name) = True Then
-            UsedNames = System.Text.RegularExpressions.Regex.Replace(UsedNames, Name, "")
+        If Regex.IsMatch(UsedNames, Name) = True Then
+            UsedNames = Regex.Replace(UsedNames, Name, "")
         End If
 
     End Sub
