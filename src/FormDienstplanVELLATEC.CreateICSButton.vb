@@ -78,7 +78,7 @@ Partial Public Class FormDienstplanVELLATEC
 
     End Function
 
-    Private Sub ButtonCreateCSV_Click(sender As Object, e As EventArgs) Handles ButtonCreateICS.Click
+    Private Sub ButtonCreateICS_Click(sender As Object, e As EventArgs) Handles ButtonCreateICS.Click
 
         Dim CurrentMAName = ""
         ButtonCancelPressed = False

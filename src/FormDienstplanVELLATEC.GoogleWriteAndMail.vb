@@ -292,7 +292,7 @@ Partial Public Class FormDienstplanVELLATEC
     End Sub
     '########################################################################################
 
-    Private Sub DGVPreView_MouseLeave(sender As Object, e As EventArgs) Handles DGVPreView.MouseCaptureChanged      ' zeige Markiert im Kalender
+    Private Sub DGVPreView_MouseCaptureChanged(sender As Object, e As EventArgs) Handles DGVPreView.MouseCaptureChanged      ' zeige Markiert im Kalender
         If DGVAlreadySetted = False Then
             Dim CurrentRowDat As Integer = DGVPreView.CurrentCell.RowIndex
             Dim CurrentColDat As Integer = DGVPreView.CurrentCell.ColumnIndex

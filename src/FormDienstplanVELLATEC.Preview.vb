@@ -142,11 +142,11 @@ Partial Public Class FormDienstplanVELLATEC
 
     End Sub
 
-    Private Sub DGVDienst_CellContentClick_1(sender As Object, e As DataGridViewCellEventArgs) Handles DGVDienst.CellContentClick
+    Private Sub DGVDienst_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles DGVDienst.CellContentClick
 
     End Sub
 
-    Private Sub DGVDienst_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles DGVDienst.CellContentDoubleClick
+    Private Sub DGVDienst_CellContentDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DGVDienst.CellContentDoubleClick
         ' Double-clicking a shift adds it, the same as the add button.
         ButtonAddDienst_Click(sender, e)
     End Sub

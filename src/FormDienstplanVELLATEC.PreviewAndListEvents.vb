@@ -210,7 +210,7 @@ Partial Public Class FormDienstplanVELLATEC
 
     End Sub
 
-    Private Sub DGVDienste_CellContentClick_1(sender As Object, e As DataGridViewCellEventArgs) Handles DGVZuSchreibendeDienste.CellContentClick
+    Private Sub DGVZuSchreibendeDienste_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles DGVZuSchreibendeDienste.CellContentClick
 
         Dim currentRowIndex As Integer = DGVZuSchreibendeDienste.CurrentCell.RowIndex
         Dim currentColumnIndex As Integer = DGVZuSchreibendeDienste.CurrentCell.ColumnIndex
@@ -261,14 +261,14 @@ Partial Public Class FormDienstplanVELLATEC
     ''' UserDeletingRow fires while the row still exists, so its values are read here before it is
     ''' removed.
     ''' </summary>
-    Private Sub DGVDienste_CellContentClick(sender As Object, e As DataGridViewRowCancelEventArgs) Handles DGVZuSchreibendeDienste.UserDeletingRow
+    Private Sub DGVZuSchreibendeDienste_UserDeletingRow(sender As Object, e As DataGridViewRowCancelEventArgs) Handles DGVZuSchreibendeDienste.UserDeletingRow
 
 
         CheckPreViewExist(e.Row.Cells(DiensteDatum.Index).Value + "", e.Row.Cells(DiensteDatumEnde.Index).Value + "", e.Row.Cells(DiensteDienst.Index).Value + "", e.Row.Cells(DiensteName.Index).Value + "", e.Row.Cells(DiensteBemerkung.Index).Value + "", True)
 
     End Sub
 
-    Private Sub KeyPastePDK(sender As Object, e As KeyEventArgs) Handles DGVZuSchreibendeDienste.KeyDown
+    Private Sub DGVZuSchreibendeDienste_KeyDown(sender As Object, e As KeyEventArgs) Handles DGVZuSchreibendeDienste.KeyDown
         If e.KeyCode = Keys.Delete Then
             Call DeleteEntry()
             Exit Sub

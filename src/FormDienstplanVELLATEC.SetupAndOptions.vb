@@ -5,7 +5,7 @@ Imports Google.Apis.Calendar.v3.Data
 Partial Public Class FormDienstplanVELLATEC
     Inherits System.Windows.Forms.Form
 
-    Private Sub DGVSetupMA_CellChangeClick(sender As Object, e As DataGridViewCellEventArgs) Handles DGVSetupMA.CellEndEdit 'Daten in End-Campletiondaten übernehmen
+    Private Sub DGVSetupMA_CellEndEdit(sender As Object, e As DataGridViewCellEventArgs) Handles DGVSetupMA.CellEndEdit 'Daten in End-Campletiondaten übernehmen
 
         Dim currow As Integer = DGVSetupMA.CurrentRow.Index
         Dim curCol As Integer = DGVSetupMA.CurrentCell.ColumnIndex

@@ -138,7 +138,7 @@ Partial Public Class FormDienstplanVELLATEC
         End If
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles ButtonRefreshGoogleEntries.Click
+    Private Sub ButtonRefreshGoogleEntries_Click(sender As Object, e As EventArgs) Handles ButtonRefreshGoogleEntries.Click
         ReadGoogleCalendar(False)
     End Sub
     Private Sub ReadGoogleCalendar(ReadGoogleToDGV As Boolean)
@@ -350,7 +350,7 @@ Partial Public Class FormDienstplanVELLATEC
         SetupChanged(ChangeDiensteTable, "Setup geändert. Bitte speichern.")
     End Sub
 
-    Private Sub ButtonReset_Click(sender As Object, e As EventArgs) Handles ButtonResetMA.Click
+    Private Sub ButtonResetMA_Click(sender As Object, e As EventArgs) Handles ButtonResetMA.Click
         Dim resp As MsgBoxResult = MsgBox("Möchtest Du Wirklich alle Mitarbeitereinstellungen zurücksetzen?", MsgBoxStyle.OkCancel + MsgBoxStyle.Question + MsgBoxStyle.Critical)
         If resp = 2 Then
             Exit Sub
@@ -410,7 +410,7 @@ Partial Public Class FormDienstplanVELLATEC
         End If
     End Sub
 
-    Private Sub DGVSetupMA_CellChangeClickStart(sender As Object, e As DataGridViewCellCancelEventArgs) Handles DGVSetupMA.CellBeginEdit
+    Private Sub DGVSetupMA_CellBeginEdit(sender As Object, e As DataGridViewCellCancelEventArgs) Handles DGVSetupMA.CellBeginEdit
 
         Dim iRow As Integer, iColumn As Integer
         iRow = DGVSetupMA.CurrentRow.Index

@@ -107,7 +107,7 @@ Partial Public Class FormDienstplanVELLATEC
 
 #Region "Start-Up App"
     Public Startup = True
-    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub FormDienstplanVELLATEC_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         curLocale = CultureInfo.CurrentCulture.KeyboardLayoutId
 
         Me.Text = "Dienstplan VELLATEC V" & My.Application.Info.Version.Major & "." & My.Application.Info.Version.Minor & "." & My.Application.Info.Version.Build
@@ -366,7 +366,7 @@ Partial Public Class FormDienstplanVELLATEC
     End Sub
 
 #Region "ExitApp"
-    Private Sub Form1_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub FormDienstplanVELLATEC_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         If CloseProg() = False Then
             e.Cancel = True
             Exit Sub
