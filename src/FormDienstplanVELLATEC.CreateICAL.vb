@@ -29,9 +29,6 @@ Partial Public Class FormDienstplanVELLATEC
 
         Dim WriteSpecial As Boolean = False
 
-        Dim VariableName,
-                WriteMailTo
-
         Dim ICAL_MPA_DateiName As String = ""
         Dim ICAL_MPA_DateiNameSpecial As String = ""
 

@@ -83,8 +83,7 @@ Partial Public Class FormDienstplanVELLATEC
         Dim CurrentMAName = ""
         ButtonCancelPressed = False
         ' At least two grid rows are required, so one row besides the last must exist.
-        Dim Dummy = DGVZuSchreibendeDienste.Rows.Count - 2
-        If Dummy < 0 Then
+        If DGVZuSchreibendeDienste.Rows.Count - 2 < 0 Then
             MsgBox("Keine Dienste/Termine angegeben.", vbExclamation)
             Exit Sub
         End If

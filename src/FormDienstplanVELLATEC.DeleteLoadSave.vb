@@ -235,7 +235,6 @@ Partial Public Class FormDienstplanVELLATEC
 
         Dim Actu_Name, Datum, Dienst, Datum_End, Bemerkung As Object
         '_________________________________________________________________________
-        Dim Startdate = MonthCalendar1.SelectionRange.Start.Year.ToString + "/" + NormalizeDayMonth(MonthCalendar1.SelectionRange.Start.Month.ToString) + "/" + NormalizeDayMonth(MonthCalendar1.SelectionRange.Start.Day.ToString)
 
 
         '_________________________________________________________________________

@@ -100,7 +100,7 @@ Partial Public Class FormDienstplanVELLATEC
                     End If
                     ProgressBar1.Value = 0
                     Dim aktiv As Integer = 0
-                    Dim total As Integer = CInt(request.Execute.Items.Count)
+                    Dim total As Integer = request.Execute.Items.Count
                     For Each myCalEvent As Data.Event In request.Execute.Items
                         If IsCancelPressed() = True Then Exit Sub
                         ' The bar is set before the counter is increased, so it goes from 0 to 100
@@ -295,7 +295,6 @@ Partial Public Class FormDienstplanVELLATEC
     Private Sub DGVPreView_MouseCaptureChanged(sender As Object, e As EventArgs) Handles DGVPreView.MouseCaptureChanged      ' zeige Markiert im Kalender
         If DGVAlreadySetted = False Then
             Dim CurrentRowDat As Integer = DGVPreView.CurrentCell.RowIndex
-            Dim CurrentColDat As Integer = DGVPreView.CurrentCell.ColumnIndex
 
             ' Start begins at the largest date and end at the smallest, so the first selected cell
             ' replaces both.

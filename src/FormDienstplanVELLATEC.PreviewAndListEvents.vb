@@ -213,7 +213,6 @@ Partial Public Class FormDienstplanVELLATEC
     Private Sub DGVZuSchreibendeDienste_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles DGVZuSchreibendeDienste.CellContentClick
 
         Dim currentRowIndex As Integer = DGVZuSchreibendeDienste.CurrentCell.RowIndex
-        Dim currentColumnIndex As Integer = DGVZuSchreibendeDienste.CurrentCell.ColumnIndex
 
         Dim DienstDatum = DGVZuSchreibendeDienste(DiensteDatum.Index, currentRowIndex).Value + ""
         Dim DienstName = DGVZuSchreibendeDienste(DiensteName.Index, currentRowIndex).Value + ""

@@ -6,7 +6,6 @@ Imports System.Threading
 Imports Google.Apis.Calendar.v3
 Imports Google.Apis.Calendar.v3.Data
 Imports Google.Apis.Services
-Imports System.Globalization
 Imports System.Reflection
 
 Partial Public Class FormDienstplanVELLATEC
@@ -108,8 +107,6 @@ Partial Public Class FormDienstplanVELLATEC
 #Region "Start-Up App"
     Public Startup = True
     Private Sub FormDienstplanVELLATEC_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        curLocale = CultureInfo.CurrentCulture.KeyboardLayoutId
-
         Me.Text = "Dienstplan VELLATEC V" & My.Application.Info.Version.Major & "." & My.Application.Info.Version.Minor & "." & My.Application.Info.Version.Build
 
         AddToDebugWindow(Me.Text)
@@ -466,14 +463,12 @@ Partial Public Class FormDienstplanVELLATEC
         Me.Close()
     End Sub
     ''' <summary>
-    ''' Returns True when closing may go on. Acknowledge is always True, so each test reads "flag is
-    ''' set". Because of ElseIf only one question is asked, and staff changes take precedence.
-    ''' Cancel also clears that flag, so the next attempt closes without asking again.
+    ''' Returns True when closing may go on. Because of ElseIf only one question is asked, and staff
+    ''' changes take precedence. Cancel also clears that flag, so the next attempt closes without
+    ''' asking again.
     ''' </summary>
     Private Function CloseProg()
-        Dim Acknowledge As Boolean = True
-
-        If Acknowledge = ChangeMATable Then
+        If ChangeMATable = True Then
             If MsgBox("Du hast die Änderungen an den Mitarbeitern nicht gespeichert." & vbNewLine & vbNewLine &
                       "Wirklich Beenden?",
                       vbOKCancel + vbCritical) = MsgBoxResult.Cancel Then
@@ -481,7 +476,7 @@ Partial Public Class FormDienstplanVELLATEC
                 ChangeMATable = False
                 Exit Function
             End If
-        ElseIf Acknowledge = ChangeGoogleLink Then
+        ElseIf ChangeGoogleLink = True Then
             If MsgBox("Du hast die Änderungen am Google Kalender Link nicht gespeichert." & vbNewLine & vbNewLine &
                       "Wirklich Beenden?",
                       vbOKCancel + vbCritical) = MsgBoxResult.Cancel Then

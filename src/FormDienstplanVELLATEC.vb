@@ -14,14 +14,9 @@ Partial Public Class FormDienstplanVELLATEC
     ''' </summary>
     Dim service As CalendarService
     ''' <summary>
-    ''' Same rule again: the paths and file names here are Object, not String, so string operations
-    ''' on them are only checked at run time.
+    ''' The named colours of GetColors, to which GetClosestColor snaps a picked duty colour.
     ''' </summary>
     Public Colours As Object
-    ''' <summary>
-    ''' Object as well, so anything read from it before assignment is Nothing.
-    ''' </summary>
-    Dim curLocale As Object
 
     'Hinweis: Die folgende Prozedur ist für den Windows Form-Designer erforderlich.
     'Das Bearbeiten ist mit dem Windows Form-Designer möglich.  
