@@ -21,15 +21,13 @@ Partial Public Class FormDienstplanVELLATEC
                     ' the search goes on, so without another match a second row is added for the
                     ' same person and date.
                     If DGVZuSchreibendeDienste.Item(DiensteDienst.Index, i).Value = "Büro" Or Dienst = "Büro" Then Continue For
-                    ' OkCancel (1) Or AbortRetryIgnore (2) gives 3, the Yes/No/Cancel button set,
-                    ' which is why the answer is matched against Yes, No and Cancel.
-                    Dim result = MsgBox("Der Eintrag exestiert schon :" + vbNewLine + vbNewLine + DateSelect + " " + SelectedName + " " + DGVZuSchreibendeDienste.Item(DiensteDienst.Index, i).Value + vbNewLine + vbNewLine + "überschreiben?", MsgBoxStyle.OkCancel Or MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.Information)
+                    Dim result = MsgBox("Der Eintrag exestiert schon :" + vbNewLine + vbNewLine + DateSelect + " " + SelectedName + " " + DGVZuSchreibendeDienste.Item(DiensteDienst.Index, i).Value + vbNewLine + vbNewLine + "überschreiben?", MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Information)
                     Select Case result
-                        Case result.Yes
+                        Case MsgBoxResult.Yes
                             YesNoCancel = "Yes"
-                        Case result.No
+                        Case MsgBoxResult.No
                             YesNoCancel = "No"
-                        Case result.Cancel
+                        Case MsgBoxResult.Cancel
                             YesNoCancel = "Cancel"
                     End Select
 

@@ -178,7 +178,7 @@ Partial Public Class FormDienstplanVELLATEC
                         ' Absence is recognised only by the cell having the "Abwesend" colour.
                         ' "Ferien" and "Kompensation" are booked without asking.
                         If DGVPreView.Item(newDictNamenPreviewColumn.Item(MA), ZeilenIndex).Style.BackColor = Color.FromName(newDictDiensteColor.Item("Abwesend")) AndAlso (Dienst <> "Ferien" And Dienst <> "Kompensation") Then
-                            DialogResult = MsgBox(MA + " hat frei: " + DatumString + vbNewLine + vbNewLine + "Trotzdem Dienst """ + Dienst + """ einfügen?", MsgBoxStyle.OkCancel Or MsgBoxStyle.Question Or MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.Critical)
+                            DialogResult = MsgBox(MA + " hat frei: " + DatumString + vbNewLine + vbNewLine + "Trotzdem Dienst """ + Dienst + """ einfügen?", MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question Or MsgBoxStyle.Critical)
                             If DialogResult = DialogResult.Yes Then
                                 ErsatzDienst = "Yes"
                             ElseIf DialogResult = DialogResult.No Then

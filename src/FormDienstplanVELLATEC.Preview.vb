@@ -61,8 +61,7 @@ Partial Public Class FormDienstplanVELLATEC
 
             Next
 
-            ' With Sunday as day 1, 7 is Saturday and 1 is Sunday.
-            If Weekday(PreviewDate, FirstDayOfWeek.Sunday) = 7 Or Weekday(PreviewDate, FirstDayOfWeek.Sunday) = 1 Then
+            If Weekday(PreviewDate, FirstDayOfWeek.Sunday) = FirstDayOfWeek.Saturday Or Weekday(PreviewDate, FirstDayOfWeek.Sunday) = FirstDayOfWeek.Sunday Then
                 DGVPreView.Rows(DGVPreView.Rows.Count - 1).DefaultCellStyle.BackColor = Drawing.Color.LightGray
             End If
 

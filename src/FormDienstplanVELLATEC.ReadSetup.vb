@@ -274,7 +274,7 @@ Partial Public Class FormDienstplanVELLATEC
                                 newDictDiensteColor.Add(ArraySplitSek(DictHeader(DGVSetupDiensteDienst.Name)), ArraySplitSek(DictHeader(DGVSetupDiensteFarbe.Name)))
                             End If
 
-                            If ArraySplitSek(4) Then
+                            If ArraySplitSek(DictHeader(DGVSetupDiensteSpecial.Name)) Then
                                 newDictSpecialDienste.Add(ArraySplitSek(DictHeader(DGVSetupDiensteDienst.Name)), CBool(ArraySplitSek(DictHeader(DGVSetupDiensteSpecial.Name))))
                             End If
                         End If
@@ -349,8 +349,8 @@ Partial Public Class FormDienstplanVELLATEC
             ' The name cell is locked for the fixed preview shifts and for every shift listed in
             ' newDictSpecialDienste.
             If newDictPreviewFixeDiensteColumn.Exists(s) Or newDictSpecialDienste.Exists(s) Then
-                DGVSetupDienst.Item(0, Counter).ReadOnly = True
-                DGVSetupDienst.Item(0, Counter).ToolTipText = "Dieser Dienstname kann nicht geändert werden."
+                DGVSetupDienst.Item(DGVSetupDiensteDienst.Index, Counter).ReadOnly = True
+                DGVSetupDienst.Item(DGVSetupDiensteDienst.Index, Counter).ToolTipText = "Dieser Dienstname kann nicht geändert werden."
                 Select Case s
                     Case "Büro"
                         DGVSetupDienst.Item(DGVSetupDiensteSpecial.Index, Counter).ReadOnly = True
@@ -359,14 +359,14 @@ Partial Public Class FormDienstplanVELLATEC
                     Case "Teamsitzung"
                         DGVSetupDienst.Item(DGVSetupDiensteSpecial.Index, Counter).ReadOnly = True
                     Case "Spät 2"
-                        DGVDienst.Item(0, Counter).ToolTipText = "Dieser Dienst gilt nur für Montag!"
-                        DGVSetupDienst.Item(0, Counter).ToolTipText = "Dieser Dienstname kann nicht geändert werden." & vbNewLine & "Dieser Dienst gilt nur für Montag!"
+                        DGVDienst.Item(DienstDienst.Index, Counter).ToolTipText = "Dieser Dienst gilt nur für Montag!"
+                        DGVSetupDienst.Item(DGVSetupDiensteDienst.Index, Counter).ToolTipText = "Dieser Dienstname kann nicht geändert werden." & vbNewLine & "Dieser Dienst gilt nur für Montag!"
                 End Select
                 Application.DoEvents()
             End If
             If s = "Büro" Then
-                DGVDienst.Item(0, Counter).ToolTipText = "Spezielle Zusätzliche Aufgaben von Chef MPA"
-                DGVSetupDienst.Item(0, Counter).ToolTipText = "Dieser Dienstname kann nicht geändert werden." & vbNewLine & DGVDienst.Item(0, Counter).ToolTipText
+                DGVDienst.Item(DienstDienst.Index, Counter).ToolTipText = "Spezielle Zusätzliche Aufgaben von Chef MPA"
+                DGVSetupDienst.Item(DGVSetupDiensteDienst.Index, Counter).ToolTipText = "Dieser Dienstname kann nicht geändert werden." & vbNewLine & DGVDienst.Item(DienstDienst.Index, Counter).ToolTipText
             End If
             Counter += 1
         Next

@@ -78,11 +78,11 @@ Partial Public Class FormDienstplanVELLATEC
 
     ''' <summary>
     ''' Takes Object fields in a Boolean ByRef parameter, and the value is written back after the
-    ''' call. The 1 becomes True.
+    ''' call.
     ''' </summary>
     Private Sub SetupChanged(ByRef ChangedPos As Boolean, TextToDisplay As String) ' Setup Rot KPosition bereitstellen und Label anzeigen lassen '
-        ChangedPos = 1
-        ToolStripStatusLabel2.Visible = 1
+        ChangedPos = True
+        ToolStripStatusLabel2.Visible = True
         ToolStripStatusLabel2.Text = TextToDisplay
     End Sub
 
@@ -138,7 +138,7 @@ Partial Public Class FormDienstplanVELLATEC
                         End If
                     Next
 
-                    SetDGVPreView(0, DoAddRapportToICS)
+                    SetDGVPreView(False, DoAddRapportToICS)
                 End If
             End If
 
@@ -152,7 +152,7 @@ Partial Public Class FormDienstplanVELLATEC
 
 
     Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
-        CheckBoxStandardSettings.Checked = 1
+        CheckBoxStandardSettings.Checked = True
         ' Setting Checked raises no event when the box is already checked, so the direct call
         ' still clears the other boxes.
         RadioButtonStandard_CheckedChanged(sender, e)
@@ -162,10 +162,10 @@ Partial Public Class FormDienstplanVELLATEC
     Private Sub RadioButtonStandard_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBoxStandardSettings.CheckedChanged ' Checkboxen Standardierung setzen
 
         If CheckBoxStandardSettings.Checked Then
-            CheckBoxNoGoogleAdd.Checked = 0
-            CheckBoxAskForAddToGoogle.Checked = 0
-            CheckBoxAskForDelete.Checked = 0
-            CheckBoxAskForAddToICAL.Checked = 0
+            CheckBoxNoGoogleAdd.Checked = False
+            CheckBoxAskForAddToGoogle.Checked = False
+            CheckBoxAskForDelete.Checked = False
+            CheckBoxAskForAddToICAL.Checked = False
         End If
     End Sub
 
@@ -174,15 +174,15 @@ Partial Public Class FormDienstplanVELLATEC
     ''' </summary>
     Private Sub CheckBoxAskForAddToICAL_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBoxAskForAddToICAL.CheckedChanged ' Checkboxen Standardierung setzen
         If CheckBoxAskForAddToICAL.Checked Then
-            CheckBoxStandardSettings.Checked = 0
+            CheckBoxStandardSettings.Checked = False
         End If
     End Sub
 
     Private Sub RadioButtonNoGoogle_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBoxNoGoogleAdd.CheckedChanged ' Checkboxen Standardierung setzen
         If CheckBoxNoGoogleAdd.Checked Then
-            CheckBoxStandardSettings.Checked = 0
-            CheckBoxAskForAddToGoogle.Checked = 0
-            CheckBoxAskForDelete.Checked = 0
+            CheckBoxStandardSettings.Checked = False
+            CheckBoxAskForAddToGoogle.Checked = False
+            CheckBoxAskForDelete.Checked = False
         End If
         IsStandardChecked()
     End Sub
@@ -191,14 +191,14 @@ Partial Public Class FormDienstplanVELLATEC
     Private Sub RadioButtonNoRSZFMPA_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBoxAskForAddToGoogle.CheckedChanged ' Checkboxen Standardierung setzen
 
         If CheckBoxAskForAddToGoogle.Checked Then
-            CheckBoxStandardSettings.Checked = 0
-            CheckBoxNoGoogleAdd.Checked = 0
+            CheckBoxStandardSettings.Checked = False
+            CheckBoxNoGoogleAdd.Checked = False
         End If
         IsStandardChecked()
     End Sub
 
     Private Sub CheckBoxAskForDelete_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBoxAskForDelete.CheckedChanged
-        If CheckBoxAskForDelete.Checked Then CheckBoxStandardSettings.Checked = 0
+        If CheckBoxAskForDelete.Checked Then CheckBoxStandardSettings.Checked = False
         IsStandardChecked()
     End Sub
 
@@ -207,8 +207,8 @@ Partial Public Class FormDienstplanVELLATEC
     ''' in this test.
     ''' </summary>
     Private Sub IsStandardChecked() ' Ist Standard Checked oder nicht ? DAnn Checken !
-        If CheckBoxNoGoogleAdd.Checked = 0 And CheckBoxAskForAddToGoogle.Checked = 0 And CheckBoxAskForDelete.Checked = 0 Then
-            CheckBoxStandardSettings.Checked = 1
+        If CheckBoxNoGoogleAdd.Checked = False And CheckBoxAskForAddToGoogle.Checked = False And CheckBoxAskForDelete.Checked = False Then
+            CheckBoxStandardSettings.Checked = True
         End If
     End Sub
 
@@ -224,20 +224,20 @@ Partial Public Class FormDienstplanVELLATEC
         ' The flag is not cleared here, so once it is set every later call returns True.
         If ButtonCancelPressed Then
             IsCanceled = True
-            Waiting(0)
+            Waiting(False)
             IsCancelPressed = True
         End If
     End Function
 
     Private Sub ButtonAddGoogleToDGV_Click(sender As Object, e As EventArgs) Handles ButtonAddGoogleToDGV.Click ' Google Daten übernehmen
         TabControl1.SelectedTab = TabPageDienst
-        Waiting(1)
+        Waiting(True)
 
         ButtonDelAllDienste_Click(sender, e)
         ButtonReread_Click(sender, e)
-        ReadGoogleCalendar(1)
+        ReadGoogleCalendar(True)
         ReReadDGVPreView()
-        Waiting(0)
+        Waiting(False)
     End Sub
 
     <System.Diagnostics.DebuggerNonUserCode()>

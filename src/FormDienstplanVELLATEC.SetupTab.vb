@@ -324,8 +324,7 @@ Partial Public Class FormDienstplanVELLATEC
 
     Private Sub ButtonResetDienste_Click(sender As Object, e As EventArgs) Handles ButtonResetDienst.Click
         Dim resp As MsgBoxResult = MsgBox("Möchtest Du Wirklich alle Dienste zurücksetzen?", MsgBoxStyle.OkCancel + MsgBoxStyle.Question + MsgBoxStyle.Critical)
-        ' 2 is MsgBoxResult.Cancel.
-        If resp = 2 Then
+        If resp = MsgBoxResult.Cancel Then
             Exit Sub
         End If
 
@@ -352,7 +351,7 @@ Partial Public Class FormDienstplanVELLATEC
 
     Private Sub ButtonResetMA_Click(sender As Object, e As EventArgs) Handles ButtonResetMA.Click
         Dim resp As MsgBoxResult = MsgBox("Möchtest Du Wirklich alle Mitarbeitereinstellungen zurücksetzen?", MsgBoxStyle.OkCancel + MsgBoxStyle.Question + MsgBoxStyle.Critical)
-        If resp = 2 Then
+        If resp = MsgBoxResult.Cancel Then
             Exit Sub
         End If
 
