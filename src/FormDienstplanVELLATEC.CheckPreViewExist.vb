@@ -13,7 +13,7 @@ Partial Public Class FormDienstplanVELLATEC
 
         Dim Inhalt As String = ""
         Dim DateExist As Boolean = False
-        Dim postDate As Integer
+        Dim DateRow As Integer
 
 
         ' Any runtime error, such as a name or duty missing from a lookup or a date that does not
@@ -197,7 +197,7 @@ Partial Public Class FormDienstplanVELLATEC
 
                     Else
                         ' Only the first row with this date is used.
-                        postDate = i
+                        DateRow = i
                         DateExist = True
                         Exit For
                     End If
@@ -212,14 +212,14 @@ Partial Public Class FormDienstplanVELLATEC
                 'Preview füllen Fixe Dienste
                 For Each element In newDictPreviewFixeDiensteColumn
 
-                    Inhalt = DGVPreView.Item(newDictPreviewFixeDiensteColumn(element), postDate).Value + ""
+                    Inhalt = DGVPreView.Item(newDictPreviewFixeDiensteColumn(element), DateRow).Value + ""
 
 
                     If Len(Inhalt) > 0 Then 'Entfernen vom DGV Content
 
                         RemoveNameFromPreviev(Inhalt, SelectedName)
 
-                        DGVPreView.Item(newDictPreviewFixeDiensteColumn(element), postDate).Value = Inhalt
+                        DGVPreView.Item(newDictPreviewFixeDiensteColumn(element), DateRow).Value = Inhalt
 
                     End If
 
@@ -227,7 +227,7 @@ Partial Public Class FormDienstplanVELLATEC
 
                         If newDictPreviewFixeDiensteColumn.Exists(element) Then
 
-                            DGVPreView.Item(newDictPreviewFixeDiensteColumn(element), postDate).Style.BackColor = Color.Empty
+                            DGVPreView.Item(newDictPreviewFixeDiensteColumn(element), DateRow).Style.BackColor = Color.Empty
 
                         End If
 
@@ -240,11 +240,11 @@ Partial Public Class FormDienstplanVELLATEC
                     ' duty and the note is empty.
                     If RemoveItem = True Then
 
-                        If DGVPreView.Item(newDictNamenPreviewColumn(SelectedName), postDate).Style.BackColor = Color.FromName(newDictDiensteColor(Dienst)) Then
+                        If DGVPreView.Item(newDictNamenPreviewColumn(SelectedName), DateRow).Style.BackColor = Color.FromName(newDictDiensteColor(Dienst)) Then
 
-                            If Len(DGVPreView.Item(newDictNamenPreviewColumn(SelectedName), postDate).Value) = 0 Then
+                            If Len(DGVPreView.Item(newDictNamenPreviewColumn(SelectedName), DateRow).Value) = 0 Then
 
-                                DGVPreView.Item(newDictNamenPreviewColumn(SelectedName), postDate).Style.BackColor =
+                                DGVPreView.Item(newDictNamenPreviewColumn(SelectedName), DateRow).Style.BackColor =
                                     System.Drawing.Color.Empty
 
                             End If
@@ -255,14 +255,14 @@ Partial Public Class FormDienstplanVELLATEC
 
                     End If
 
-                    If Len(DGVPreView.Item(newDictNamenPreviewColumn(SelectedName), postDate).Value + "") = 0 Then
+                    If Len(DGVPreView.Item(newDictNamenPreviewColumn(SelectedName), DateRow).Value + "") = 0 Then
 
-                        DGVPreView.Item(newDictNamenPreviewColumn(SelectedName), postDate).Value = Bemerkung
+                        DGVPreView.Item(newDictNamenPreviewColumn(SelectedName), DateRow).Value = Bemerkung
 
                     Else
-                        If (DGVPreView.Item(newDictNamenPreviewColumn(SelectedName), postDate).Value + "").Contains(Bemerkung) = False Then
+                        If (DGVPreView.Item(newDictNamenPreviewColumn(SelectedName), DateRow).Value + "").Contains(Bemerkung) = False Then
 
-                            DGVPreView.Item(newDictNamenPreviewColumn(SelectedName), postDate).Value = DGVPreView.Item(newDictNamenPreviewColumn(SelectedName), postDate).Value + "," + Bemerkung
+                            DGVPreView.Item(newDictNamenPreviewColumn(SelectedName), DateRow).Value = DGVPreView.Item(newDictNamenPreviewColumn(SelectedName), DateRow).Value + "," + Bemerkung
 
                         End If
 
@@ -270,23 +270,23 @@ Partial Public Class FormDienstplanVELLATEC
 
                 End If
 
-                SetDGVRowColor(Dienst, DGVPreView, False, newDictNamenPreviewColumn(SelectedName), postDate)
+                SetDGVRowColor(Dienst, DGVPreView, False, newDictNamenPreviewColumn(SelectedName), DateRow)
 
                 If newDictPreviewFixeDiensteColumn.Exists(Dienst) Then
 
-                    SetDGVRowColor(Dienst, DGVPreView, False, newDictPreviewFixeDiensteColumn(Dienst), postDate)
+                    SetDGVRowColor(Dienst, DGVPreView, False, newDictPreviewFixeDiensteColumn(Dienst), DateRow)
 
-                    Inhalt = DGVPreView.Item(newDictPreviewFixeDiensteColumn(Dienst), postDate).Value + ""
+                    Inhalt = DGVPreView.Item(newDictPreviewFixeDiensteColumn(Dienst), DateRow).Value + ""
 
                     If Len(Inhalt) > 0 Then 'Preview Fixe Dienste füllen
 
                         ' Several people on one fixed duty are joined with " / ", for example "A /
                         ' B".
-                        DGVPreView.Item(newDictPreviewFixeDiensteColumn(Dienst), postDate).Value = Inhalt + " / " + SelectedName
+                        DGVPreView.Item(newDictPreviewFixeDiensteColumn(Dienst), DateRow).Value = Inhalt + " / " + SelectedName
 
                     Else
 
-                        DGVPreView.Item(newDictPreviewFixeDiensteColumn(Dienst), postDate).Value = SelectedName
+                        DGVPreView.Item(newDictPreviewFixeDiensteColumn(Dienst), DateRow).Value = SelectedName
 
                     End If
 
@@ -307,24 +307,24 @@ Partial Public Class FormDienstplanVELLATEC
 
                     ' The new row is appended unsorted. The range branch sorts before scanning.
                     DGVPreView.Rows.Add(New Object() {neuerEintrag, DateSelect})
-                    postDate = DGVPreView.Rows.Count - 1
+                    DateRow = DGVPreView.Rows.Count - 1
 
 
                     If newDictPreviewFixeDiensteColumn.Exists(Dienst) Then 'Preview Fixe Dienste füllen
 
-                        SetDGVRowColor(Dienst, DGVPreView, False, newDictPreviewFixeDiensteColumn(Dienst), postDate)
+                        SetDGVRowColor(Dienst, DGVPreView, False, newDictPreviewFixeDiensteColumn(Dienst), DateRow)
 
-                        DGVPreView.Item(newDictPreviewFixeDiensteColumn(Dienst), postDate).Value = SelectedName
+                        DGVPreView.Item(newDictPreviewFixeDiensteColumn(Dienst), DateRow).Value = SelectedName
 
                         If newDictNamenPreviewColumn.Exists(SelectedName) Then
 
-                            DGVPreView.Item(newDictNamenPreviewColumn(SelectedName), postDate).Value = Bemerkung
+                            DGVPreView.Item(newDictNamenPreviewColumn(SelectedName), DateRow).Value = Bemerkung
 
                         End If
 
                     End If
 
-                    SetDGVRowColor(Dienst, DGVPreView, False, newDictNamenPreviewColumn(SelectedName), postDate)
+                    SetDGVRowColor(Dienst, DGVPreView, False, newDictNamenPreviewColumn(SelectedName), DateRow)
                 End If
             End If
 

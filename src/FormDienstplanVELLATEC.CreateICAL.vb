@@ -13,7 +13,7 @@ Partial Public Class FormDienstplanVELLATEC
     ''' both files.
     ''' </summary>
     Private Sub CreateICAL(ByVal ICAL_MPA_Name)
-        Dim Dienst As String = ""
+        Dim MPAName As String = ""
         Dim iCAL As String = ""
         Dim iCALSpecial As String = ""
 
@@ -84,16 +84,16 @@ Partial Public Class FormDienstplanVELLATEC
             End If
 
             ' Adding "" turns an empty cell into an empty string, so Trim and Len work on it.
-            Dienst = Trim(DGVZuSchreibendeDienste(DiensteName.Index, i).Value + "")
+            MPAName = Trim(DGVZuSchreibendeDienste(DiensteName.Index, i).Value + "")
 
             ' Cancelling leaves the sub before anything is written or mailed.
             If IsCancelPressed() = True Then
                 Exit Sub
             End If
 
-            If Len(Dienst) > 0 Then
+            If Len(MPAName) > 0 Then
                 ' A person's file also gets every row assigned to AllMPA.
-                If (ICAL_MPA_Name = "All") Or (Dienst = ICAL_MPA_Name) Or (Dienst = AllMPA) Then
+                If (ICAL_MPA_Name = "All") Or (MPAName = ICAL_MPA_Name) Or (MPAName = AllMPA) Then
                     IcalDatumTemp = DGVZuSchreibendeDienste(DiensteDatum.Index, i).Value
                     IcalDatumGoogle = CheckSetDateTime(IcalDatumTemp, "/")
                     DienstGruppe = DGVZuSchreibendeDienste(DiensteDienst.Index, i).Value
@@ -114,7 +114,7 @@ Partial Public Class FormDienstplanVELLATEC
                     iCAL += "UID:" + DateTime.Now.ToString + i.ToString + vbCrLf
                     iCAL += "CLASS:PRIVATE" + vbCrLf
 
-                    iCAL += "SUMMARY:" + Dienst + " " + DienstGruppe + vbCrLf
+                    iCAL += "SUMMARY:" + MPAName + " " + DienstGruppe + vbCrLf
                     iCAL += "DESCRIPTION:" + Bemerkung + vbCrLf
 
                     ' Google gets dashes, while the ics file uses the date produced by
@@ -169,14 +169,14 @@ Partial Public Class FormDienstplanVELLATEC
 
                         Select Case ICAL_MPA_Name
                             Case "All"
-                                AddToGoogleCalendar(GoogleCalendarAll, GooDatum, GooDatumEnde, Dienst + GoogleDienst, Bemerkung, WholeDay)
+                                AddToGoogleCalendar(GoogleCalendarAll, GooDatum, GooDatumEnde, MPAName + GoogleDienst, Bemerkung, WholeDay)
                             Case Else
 
                                 ' Reset for each row, because the flag is declared outside the
                                 ' loop.
                                 weghiermit = False
 
-                                Select Case Dienst
+                                Select Case MPAName
                                     Case AllMPA
                                         If newDictNameNotAvailable.Exists(ICAL_MPA_Name) Then
                                             NameNichtVerfuegbar = newDictNameNotAvailable.Item(ICAL_MPA_Name)
@@ -196,8 +196,8 @@ Partial Public Class FormDienstplanVELLATEC
                                         ' "Name/AllMPA group".
                                         If Not weghiermit Then AddToGoogleCalendar(ICAL_MPA_Name, GooDatum, GooDatumEnde, ICAL_MPA_Name + "/" + AllMPA + GoogleDienst, Bemerkung, WholeDay)
                                     Case Else
-                                        ' The filter above makes Dienst equal ICAL_MPA_Name here.
-                                        AddToGoogleCalendar(Dienst, GooDatum, GooDatumEnde, Dienst + GoogleDienst, Bemerkung, WholeDay)
+                                        ' The filter above makes MPAName equal ICAL_MPA_Name here.
+                                        AddToGoogleCalendar(MPAName, GooDatum, GooDatumEnde, MPAName + GoogleDienst, Bemerkung, WholeDay)
                                 End Select
 
                         End Select

@@ -20,7 +20,7 @@ Partial Public Class FormDienstplanVELLATEC
         On Error Resume Next
         AppExcel = CreateObject("Excel.Application")
         Dim wa = AppExcel.Workbooks.add
-        Dim obj1, obj2
+        Dim objSheetICS, objSheetSetup
 
         If Err.Number <> 0 Then
             MsgBox(Err.Description & vbNewLine & vbNewLine & "Excel application Not installed.", MsgBoxStyle.Question + MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxSetForeground)
@@ -62,18 +62,18 @@ Partial Public Class FormDienstplanVELLATEC
         Dim objSheet2 = wa.Worksheets(2)
 
         ' Name die Arbeitsmappe nach Start und Enddatum
-        Dim MoY As String = "Dienstplan_VELLATEC_"
+        Dim BookNamePrefix As String = "Dienstplan_VELLATEC_"
         ' Sheet name comes from the first preview row. The prefix is 20 characters and year-month
         ' adds at most 7, so 27 stays within Excel's sheet-name limit.
-        szNewBookName = MoY & Year(CDate(DGVPreView.Item(PreviewDatum.Index, 0).Value)).ToString & "-" & Month(CDate(DGVPreView.Item(PreviewDatum.Index, 0).Value)).ToString
+        szNewBookName = BookNamePrefix & Year(CDate(DGVPreView.Item(PreviewDatum.Index, 0).Value)).ToString & "-" & Month(CDate(DGVPreView.Item(PreviewDatum.Index, 0).Value)).ToString
         NewSheet = szNewBookName
         If Len(szNewBookName) > 30 Then
             NewSheet = Strings.Left(szNewBookName, 30)
         End If
         objSheet1.Name = NewSheet
 
-        MoY = "Dienstplan_VELLATEC_"
-        szNewBookName = MoY & Year(CDate(DGVPreView.Item(PreviewDatum.Index, DGVPreView.Rows.Count - 1).Value)).ToString & "-" & Month(CDate(DGVPreView.Item(PreviewDatum.Index, DGVPreView.Rows.Count - 1).Value)).ToString
+        BookNamePrefix = "Dienstplan_VELLATEC_"
+        szNewBookName = BookNamePrefix & Year(CDate(DGVPreView.Item(PreviewDatum.Index, DGVPreView.Rows.Count - 1).Value)).ToString & "-" & Month(CDate(DGVPreView.Item(PreviewDatum.Index, DGVPreView.Rows.Count - 1).Value)).ToString
         NewSheet = szNewBookName
         If Len(szNewBookName) > 30 Then
             NewSheet = Strings.Left(szNewBookName, 30)
@@ -124,8 +124,8 @@ Partial Public Class FormDienstplanVELLATEC
                 End If
             End If
 
-            Dim TS As Object = False
-            Dim RA As Object = False
+            Dim HasTeamsitzung As Object = False
+            Dim HasRapport As Object = False
 
             ccount = 1
             For col = 0 To DGVPreView.ColumnCount - 1
@@ -150,10 +150,10 @@ Partial Public Class FormDienstplanVELLATEC
                 End If
 
                 If DGVPreView.Item(col, i).Style.BackColor = Color.FromName(newDictDiensteColor("Teamsitzung")) Then
-                    TS = True
+                    HasTeamsitzung = True
                 End If
                 If DGVPreView.Item(col, i).Style.BackColor = Color.FromName(newDictDiensteColor("Rapport")) Then
-                    RA = True
+                    HasRapport = True
                 End If
 
                 ccount = ccount + 1
@@ -164,11 +164,11 @@ Partial Public Class FormDienstplanVELLATEC
             ccount = DGVPreView.ColumnCount
 
             ' Für Teamsitzung/ Rapport noch eine extra Spalte einfügen
-            If TS Then
+            If HasTeamsitzung Then
                 objSheetActual.Cells(rcount, ccount + 1).Value = "Teamsitzung"
                 objSheetActual.Cells(rcount, ccount + 1).Interior.Color = ColorTranslator.ToOle(Color.FromName(newDictDiensteColor("Teamsitzung")))
             End If
-            If RA Then
+            If HasRapport Then
                 objSheetActual.Cells(rcount, ccount + 1).Value = "Rapport"
                 objSheetActual.Cells(rcount, ccount + 1).Interior.Color = ColorTranslator.ToOle(Color.FromName(newDictDiensteColor("Rapport")))
             End If
@@ -229,20 +229,20 @@ Partial Public Class FormDienstplanVELLATEC
         ' calls further down.
         If AppExcel.ActiveWorkbook.Worksheets.Count < 3 Then
             AppExcel.ActiveWorkbook.Sheets.Add.Name = "ICS_Daten"
-            obj1 = AppExcel.ActiveWorkbook.Worksheets("ICS_Daten")
+            objSheetICS = AppExcel.ActiveWorkbook.Worksheets("ICS_Daten")
         Else
-            obj1 = AppExcel.ActiveWorkbook.Worksheets(3)
-            obj1.Name = "ICS_Daten"
+            objSheetICS = AppExcel.ActiveWorkbook.Worksheets(3)
+            objSheetICS.Name = "ICS_Daten"
         End If
 
         ccount = 0
         For col = 0 To DGVZuSchreibendeDienste.ColumnCount - 1
             ccount = ccount + 1
-            obj1.Cells(1, ccount).Value = DGVZuSchreibendeDienste.Columns(col).HeaderText
+            objSheetICS.Cells(1, ccount).Value = DGVZuSchreibendeDienste.Columns(col).HeaderText
         Next
 
         ' Tells the user to leave out the header row when pasting the data back.
-        obj1.Cells(1, ccount + 1).Value = "<-- Diese Zeile NICHT mit kopieren, beim wieder Einfügen"
+        objSheetICS.Cells(1, ccount + 1).Value = "<-- Diese Zeile NICHT mit kopieren, beim wieder Einfügen"
 
         For row = 0 To DGVZuSchreibendeDienste.RowCount - 1
             rcount = 0
@@ -254,21 +254,21 @@ Partial Public Class FormDienstplanVELLATEC
 
                 ' Text format is set before the value so Excel keeps dates and times as typed and
                 ' does not convert them to numbers.
-                obj1.Cells(row + 2, rcount).NumberFormat = "@"
-                obj1.Cells(row + 2, rcount).Value = DGVZuSchreibendeDienste.Item(col, row).Value + ""
+                objSheetICS.Cells(row + 2, rcount).NumberFormat = "@"
+                objSheetICS.Cells(row + 2, rcount).Value = DGVZuSchreibendeDienste.Item(col, row).Value + ""
 
                 ' Nothing compares as Color.Empty, so only rows with an explicit colour get
                 ' filled.
                 If Not DGVZuSchreibendeDienste.Rows(row).DefaultCellStyle.BackColor = Nothing Then
-                    obj1.Cells(row + 2, rcount).Interior.Color = ColorTranslator.ToOle(DGVZuSchreibendeDienste.Rows(row).DefaultCellStyle.BackColor)
+                    objSheetICS.Cells(row + 2, rcount).Interior.Color = ColorTranslator.ToOle(DGVZuSchreibendeDienste.Rows(row).DefaultCellStyle.BackColor)
                 End If
             Next
         Next
 
-        obj1.Range("A1:Z" & DGVZuSchreibendeDienste.RowCount + 2).HorizontalAlignment = 2
-        obj1.Range("A1:Z" & DGVZuSchreibendeDienste.RowCount + 2).VerticalAlignment = 2
+        objSheetICS.Range("A1:Z" & DGVZuSchreibendeDienste.RowCount + 2).HorizontalAlignment = 2
+        objSheetICS.Range("A1:Z" & DGVZuSchreibendeDienste.RowCount + 2).VerticalAlignment = 2
         ' Spalten auf auto fit setzen
-        obj1.Range("A1:Z" & DGVZuSchreibendeDienste.RowCount + 2).EntireColumn.AutoFit()
+        objSheetICS.Range("A1:Z" & DGVZuSchreibendeDienste.RowCount + 2).EntireColumn.AutoFit()
 
         ' ==============================================================================
         ' SetupDaten - Der Reihe nach schreiben
@@ -277,16 +277,16 @@ Partial Public Class FormDienstplanVELLATEC
 
         If AppExcel.ActiveWorkbook.Worksheets.Count < 4 Then
             AppExcel.ActiveWorkbook.Sheets.Add.Name = "Setup_Daten"
-            obj2 = AppExcel.ActiveWorkbook.Worksheets("Setup_Daten")
+            objSheetSetup = AppExcel.ActiveWorkbook.Worksheets("Setup_Daten")
         Else
-            obj2 = AppExcel.ActiveWorkbook.Worksheets(4)
-            obj2.Name = "Setup_Daten"
+            objSheetSetup = AppExcel.ActiveWorkbook.Worksheets(4)
+            objSheetSetup.Name = "Setup_Daten"
         End If
         ccount = 0
 
         For col = 0 To DGVSetupMA.ColumnCount - 1
             ccount = ccount + 1
-            obj2.Cells(1, ccount).Value = DGVSetupMA.Columns(col).HeaderText
+            objSheetSetup.Cells(1, ccount).Value = DGVSetupMA.Columns(col).HeaderText
         Next
 
         For row = 0 To DGVSetupMA.RowCount - 1
@@ -300,20 +300,20 @@ Partial Public Class FormDienstplanVELLATEC
                 ' catches a tick not yet committed, written as "True"/"False".
                 If (col >= DGVSetupMo.Index And col <= DGVSetupFr.Index) Then
                     ' boolean value for checkbox
-                    obj2.Cells(row + 2, rcount).Value = Convert.ToBoolean(DGVSetupMA.Item(col, row).EditedFormattedValue).ToString
+                    objSheetSetup.Cells(row + 2, rcount).Value = Convert.ToBoolean(DGVSetupMA.Item(col, row).EditedFormattedValue).ToString
                 Else
                     ' other Strings
-                    obj2.Cells(row + 2, rcount).Value = DGVSetupMA.Item(col, row).Value + ""
+                    objSheetSetup.Cells(row + 2, rcount).Value = DGVSetupMA.Item(col, row).Value + ""
                 End If
             Next
         Next
 
         If IsCancelPressed() = True Then AppExcel.DisplayAlerts = False : AppExcel.Quit() : Exit Sub
 
-        obj2.Range("A1:Z" & DGVSetupMA.RowCount + 2).HorizontalAlignment = 2
-        obj2.Range("A1:Z" & DGVSetupMA.RowCount + 2).VerticalAlignment = 2
+        objSheetSetup.Range("A1:Z" & DGVSetupMA.RowCount + 2).HorizontalAlignment = 2
+        objSheetSetup.Range("A1:Z" & DGVSetupMA.RowCount + 2).VerticalAlignment = 2
         ' Spalten auf auto fit setzen
-        obj2.Range("A1:Z" & DGVSetupMA.RowCount + 2).EntireColumn.AutoFit()
+        objSheetSetup.Range("A1:Z" & DGVSetupMA.RowCount + 2).EntireColumn.AutoFit()
 
         ' move sheet
         AppExcel.ActiveWorkbook.Worksheets("Setup_Daten").Move(After:=AppExcel.ActiveWorkbook.Worksheets("ICS_Daten"))

@@ -8,7 +8,7 @@ Partial Public Class FormDienstplanVELLATEC
     Inherits System.Windows.Forms.Form
 
     Private Sub DisplayList(list As IList(Of CalendarListEntry))
-        Dim CSBFound As Boolean = False
+        Dim MismatchFound As Boolean = False
         Call newDictGoogleCalID.RemoveAll
         DGVGoogleCal.Rows.Clear()
         ' The red status of an earlier run must not hide this run's result.
@@ -38,7 +38,7 @@ Partial Public Class FormDienstplanVELLATEC
                     DGVGoogleCal.Item(dgvSetupGoogleID.Index, DGVGoogleCal.Rows.Count - 1).Value = ToolStripStatusLabelAllMPA.Text & " Lösche den Kalender im VELLATEC-Google, oder füge die MPA wieder hinzu."
                     DGVGoogleCal.Item(0, DGVGoogleCal.Rows.Count - 1).ToolTipText = "Beim Hinzufügen von MPA: Achte darauf, dass der Name gleich dem VELLATEC-Google-Kalender Namen ist"
                     DGVGoogleCal.Rows(DGVGoogleCal.Rows.Count - 1).DefaultCellStyle.BackColor = ToolStripStatusLabelAllMPA.BackColor
-                    CSBFound = True
+                    MismatchFound = True
                 Else
                     DGVGoogleCal.Item(0, DGVGoogleCal.Rows.Count - 1).ToolTipText = ""
                     DGVGoogleCal.Rows(DGVGoogleCal.Rows.Count - 1).DefaultCellStyle.BackColor = Color.LightGreen
@@ -64,21 +64,21 @@ Partial Public Class FormDienstplanVELLATEC
                         ToolStripStatusLabelAllMPA.BackColor = Color.Bisque
                         ToolStripStatusLabelAllMPA.Text = "Nicht alle MPA's haben einen Google Kalender!"
                     End If
-                    CSBFound = True
+                    MismatchFound = True
                 End If
             End If
         Next
-        ' CSBFound is set by either check, so green is shown only when both loops found nothing.
-        If CSBFound = False Then
+        ' MismatchFound is set by either check, so green is shown only when both loops found nothing.
+        If MismatchFound = False Then
             ToolStripStatusLabelAllMPA.Text = "Alle MPA's haben einen Google Kalender."
             ToolStripStatusLabelAllMPA.BackColor = Color.LightGreen
         End If
     End Sub
 
-    Private Sub DisplayFirstCalendarEvents(list As CalendarListEntry, ReadGoogleIntoDGV As Boolean)
+    Private Sub DisplayFirstCalendarEvents(calendar As CalendarListEntry, ReadGoogleIntoDGV As Boolean)
         Call Waiting(True)
         ' List events.
-        Dim request As EventsResource.ListRequest = service.Events.List(list.Id)
+        Dim request As EventsResource.ListRequest = service.Events.List(calendar.Id)
 
         'Get first and last date of preview
         Dim dateMinPreview As String = "9999/12/31"
@@ -130,7 +130,7 @@ Partial Public Class FormDienstplanVELLATEC
             End If
 
             ' Only calendars kept by DisplayList reach this block. Holiday calendars never do.
-            If newDictGoogleCalID.Exists(list.Summary) = True Then
+            If newDictGoogleCalID.Exists(calendar.Summary) = True Then
                 If ReadGoogleIntoDGV = True Then
 
                     'Find empty Spaces at the end of eventItem.Summary
@@ -146,7 +146,7 @@ Partial Public Class FormDienstplanVELLATEC
                     If SummaryText1.Contains("Spät 2") Then
                         SpecialDienste = "Spät 2"
                     End If
-                    Dim MPAName1 As String = list.Summary
+                    Dim MPAName1 As String = calendar.Summary
 
                     Dim startTimeString1 As String = "00:00"
                     Dim endTimeString1 As String = "00:00"
@@ -221,12 +221,12 @@ Partial Public Class FormDienstplanVELLATEC
                     AddToDebugWindow("--> Deletable Google Entries found. Will be asking for Deleting.")
                     AddToDebugWindow("-----------------------------------------------------------------")
                 Else
-                    AddToDebugWindow("- " & list.Summary & vbTab & Replace(eventItem.Summary, list.Summary, "") & vbTab & ZeitVonAlt & vbTab & eventItem.Description)
+                    AddToDebugWindow("- " & calendar.Summary & vbTab & Replace(eventItem.Summary, calendar.Summary, "") & vbTab & ZeitVonAlt & vbTab & eventItem.Description)
                 End If
 
                 FoundGoogleEntries = True
                 ' This text builds up across calls and is not cleared here.
-                FoundedGoogleEntries += list.Summary & vbTab & Replace(eventItem.Summary, list.Summary, "") & vbTab & ZeitVonAlt & vbTab & eventItem.Description & vbCrLf
+                FoundedGoogleEntries += calendar.Summary & vbTab & Replace(eventItem.Summary, calendar.Summary, "") & vbTab & ZeitVonAlt & vbTab & eventItem.Description & vbCrLf
 
             End If
 
@@ -235,7 +235,7 @@ Partial Public Class FormDienstplanVELLATEC
             Dim SummaryText As String
 
             SummaryText = eventItem.Summary
-            SummaryText = Replace(SummaryText, list.Summary, "")
+            SummaryText = Replace(SummaryText, calendar.Summary, "")
             SummaryText = Replace(SummaryText, "/Alle MPA", "")
             SummaryText = Trim(SummaryText)
 
@@ -261,10 +261,10 @@ Partial Public Class FormDienstplanVELLATEC
                 ZeitBis = ""
             End If
 
-            RichTextBoxReadedGoogleDates.Text += vbCrLf & list.Summary & vbTab & ZeitVon & vbTab & startTimeString & vbTab & endTimeString & vbTab & ZeitBis & vbTab & SummaryText & vbTab & eventItem.Description
+            RichTextBoxReadedGoogleDates.Text += vbCrLf & calendar.Summary & vbTab & ZeitVon & vbTab & startTimeString & vbTab & endTimeString & vbTab & ZeitBis & vbTab & SummaryText & vbTab & eventItem.Description
             'Find all public holidays
             'Gefunden Feiertage aktivieren
-            If list.Summary.Contains("Feiertage") Then
+            If calendar.Summary.Contains("Feiertage") Then
                 Dim exceptedPHList() As String = {"Heiligabend", "Silvester", "Sommerzeit", "Valentinstag"}
                 Dim exceptedPH As Boolean = True
                 If Not eventItem.Description Is Nothing Then

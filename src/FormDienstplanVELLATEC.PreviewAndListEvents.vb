@@ -278,7 +278,7 @@ Partial Public Class FormDienstplanVELLATEC
             Dim iRow As Integer
             Dim item
             Dim lines() As String
-            Dim File As Integer
+            Dim LineIndex As Integer
             Dim Datum
             Dim Dienst
             Dim DienstName
@@ -301,13 +301,13 @@ Partial Public Class FormDienstplanVELLATEC
             ' newline leaves an empty last line, which adds no row.
             lines = Clipboard.GetText.Split(vbLf)
 
-            For File = 0 To lines.Length - 1
+            For LineIndex = 0 To lines.Length - 1
                 If lines.Length > 1 Then
                     ' The bar runs from 0 to 100: five lines give 0, 25, 50, 75, 100. The
                     ' single-line guard avoids dividing by zero.
-                    ProgressBar1.Value = 100 * File / (lines.Length - 1)
+                    ProgressBar1.Value = 100 * LineIndex / (lines.Length - 1)
                 End If
-                item = Split(lines(File), vbTab)
+                item = Split(lines(LineIndex), vbTab)
 
                 ' A row is added only when the line has at least as many fields as there are
                 ' columns; a shorter line is passed over. Fields beyond the last column are dropped.
@@ -352,7 +352,7 @@ Partial Public Class FormDienstplanVELLATEC
                 ' The row index advances for every added row.
                 iRow = iRow + 1
 
-            Next File
+            Next LineIndex
 
             Cursor.Current = Cursors.Default
             ProgressBar1.Visible = False

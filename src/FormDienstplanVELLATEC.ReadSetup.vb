@@ -11,11 +11,11 @@ Partial Public Class FormDienstplanVELLATEC
     Private Sub ReadSetup(ClearDGVPreView As Boolean)
         Dim s, ArrayLines, ArraySplitSek As Object 'used while reading file section
         Dim WeekDay() As FirstDayOfWeek = {FirstDayOfWeek.Monday, FirstDayOfWeek.Tuesday, FirstDayOfWeek.Wednesday, FirstDayOfWeek.Thursday, FirstDayOfWeek.Friday}
-        Dim DimArray(10) As Object
+        Dim FieldValues(10) As Object
         Dim intColNr As Integer = 0
-        Dim bolornot As Boolean = False
+        Dim bolSpecialDienst As Boolean = False
         Dim Counter As Object
-        Dim keySpecialDienste As Object
+        Dim DictValue As Object
         Dim DictHeader As Object = CreateObject("Scripting.Dictionary")
         Dim bolWriteNot As Boolean
         Dim bolSpecial As Boolean
@@ -185,20 +185,20 @@ Partial Public Class FormDienstplanVELLATEC
 
                         If bolSpecial Then
                             'leerstring für dic add
-                            DimArray = Nothing
+                            FieldValues = Nothing
                             ' Size example: with the special column at index 8 and UBound 19,
                             ' indices 8 to 18 give 11 entries. This matches the default layout of
                             ' a file, three start/end/title triples, and a mail address.
-                            ReDim DimArray(UBound(ArraySplitSek) - DictHeader(DGVSetupUpNameFileSpecial.Name) - 1)
+                            ReDim FieldValues(UBound(ArraySplitSek) - DictHeader(DGVSetupUpNameFileSpecial.Name) - 1)
                             intColNr = 0
                             For col As Object = DictHeader(DGVSetupUpNameFileSpecial.Name) To UBound(ArraySplitSek) - 1
-                                DimArray(intColNr) = ArraySplitSek(col) + ""
+                                FieldValues(intColNr) = ArraySplitSek(col) + ""
 
                                 intColNr += 1
                             Next
                             ' This Add has no Exists check. A repeated name fails here, so the
                             ' first line's entry is kept.
-                            newDictSpecialICAL.Add(ArraySplitSek(DictHeader(DGVColSetUpName.Name)), DimArray)
+                            newDictSpecialICAL.Add(ArraySplitSek(DictHeader(DGVColSetUpName.Name)), FieldValues)
                         End If
                     End If
                 End If
@@ -255,8 +255,8 @@ Partial Public Class FormDienstplanVELLATEC
                 End If
             Next
 
-            DimArray = Nothing
-            ReDim DimArray(1)
+            FieldValues = Nothing
+            ReDim FieldValues(1)
             ' The first line for a shift name wins; later duplicates are skipped whole, colour
             ' included.
             For i As Integer = 2 To UBound(ArrayLines) - 1
@@ -264,9 +264,9 @@ Partial Public Class FormDienstplanVELLATEC
                     If ArrayLines(i).Contains("#") Then
                         ArraySplitSek = Split(CStr(ArrayLines(i)), "#")
                         If newDictDiensteNamen.Exists(ArraySplitSek(DictHeader(DGVSetupDiensteDienst.Name))) = False Then
-                            DimArray(0) = ArraySplitSek(DictHeader(DGVSetupDiensteStart.Name))
-                            DimArray(1) = ArraySplitSek(DictHeader(DGVSetupDiensteEnde.Name))
-                            newDictDiensteNamen.Add(ArraySplitSek(DictHeader(DGVSetupDiensteDienst.Name)), DimArray)
+                            FieldValues(0) = ArraySplitSek(DictHeader(DGVSetupDiensteStart.Name))
+                            FieldValues(1) = ArraySplitSek(DictHeader(DGVSetupDiensteEnde.Name))
+                            newDictDiensteNamen.Add(ArraySplitSek(DictHeader(DGVSetupDiensteDienst.Name)), FieldValues)
                             'Farbe
                             If Len(ArraySplitSek(DictHeader(DGVSetupDiensteFarbe.Name))) = 0 Then
                                 newDictDiensteColor.Add(ArraySplitSek(DictHeader(DGVSetupDiensteDienst.Name)), "PaleVioletRed")
@@ -333,17 +333,17 @@ Partial Public Class FormDienstplanVELLATEC
         ' because both grids were cleared above and get one row per shift in the same order.
         Counter = 0
         For Each s In newDictDiensteNamen
-            keySpecialDienste = newDictDiensteNamen(s)
+            DictValue = newDictDiensteNamen(s)
 
             'fill visuell
-            DGVDienst.Rows.Add(s, keySpecialDienste(0), keySpecialDienste(1))
+            DGVDienst.Rows.Add(s, DictValue(0), DictValue(1))
             SetDGVRowColor(s, DGVDienst, True, 0, Counter)
 
-            bolornot = False
+            bolSpecialDienst = False
             If newDictSpecialDienste.Exists(s) Then
-                bolornot = newDictSpecialDienste(s)
+                bolSpecialDienst = newDictSpecialDienste(s)
             End If
-            DGVSetupDienst.Rows.Add(s, keySpecialDienste(0), keySpecialDienste(1), newDictDiensteColor(s), bolornot)
+            DGVSetupDienst.Rows.Add(s, DictValue(0), DictValue(1), newDictDiensteColor(s), bolSpecialDienst)
             SetDGVRowColor(s, DGVSetupDienst, True, 0, Counter)
 
             ' The name cell is locked for the fixed preview shifts and for every shift listed in
@@ -400,9 +400,9 @@ Partial Public Class FormDienstplanVELLATEC
             ' Every day starts as available; only the days listed as off are unchecked.
             Mo = True : Di = True : Mi = True : Do_ = True : Fr = True
             If newDictNameNotAvailable.Exists(s) Then
-                keySpecialDienste = newDictNameNotAvailable(s)
-                For i As Integer = 0 To UBound(keySpecialDienste)
-                    Select Case keySpecialDienste(i)
+                DictValue = newDictNameNotAvailable(s)
+                For i As Integer = 0 To UBound(DictValue)
+                    Select Case DictValue(i)
                         Case FirstDayOfWeek.Monday
                             Mo = False
                         Case FirstDayOfWeek.Tuesday
@@ -419,12 +419,12 @@ Partial Public Class FormDienstplanVELLATEC
             ' Reading the MailTo entry for a name that has none returns an empty value.
             DGVSetupMA.Rows.Add(s, newDictNameMailTo(s), Mo, Di, Mi, Do_, Fr, newDictNameFileNames(s))
             If newDictSpecialICAL.Exists(s) Then
-                keySpecialDienste = newDictSpecialICAL(s)
-                For i As Integer = 0 To UBound(keySpecialDienste)
+                DictValue = newDictSpecialICAL(s)
+                For i As Integer = 0 To UBound(DictValue)
                     ' Rows.Count - 2 points at the row just added only when the grid keeps its
                     ' empty new row at the end. Special values fill the columns directly after
                     ' DGVSetupUpNameFile, in stored order.
-                    DGVSetupMA.Item(DGVSetupUpNameFile.Index + i + 1, DGVSetupMA.Rows.Count - 2).Value = keySpecialDienste(i)
+                    DGVSetupMA.Item(DGVSetupUpNameFile.Index + i + 1, DGVSetupMA.Rows.Count - 2).Value = DictValue(i)
                 Next
             End If
 

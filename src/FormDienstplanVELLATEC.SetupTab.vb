@@ -305,8 +305,8 @@ Partial Public Class FormDienstplanVELLATEC
     Private Sub DGVSetupDienstDeleteKey(sender As Object, e As KeyEventArgs) Handles DGVSetupDienst.KeyDown
         If e.KeyCode = Keys.Delete Then
             ' Teste: muß ein exestierender Dienst sein (wg. "Direktmarkierungen der zeile
-            Dim dummy = DGVSetupDienst.CurrentCell.RowIndex, _
-                cDienst = DGVSetupDienst(DGVSetupDiensteDienst.Index, dummy).Value
+            Dim iRow = DGVSetupDienst.CurrentCell.RowIndex, _
+                cDienst = DGVSetupDienst(DGVSetupDiensteDienst.Index, iRow).Value
             ' Fixed preview columns and special services must stay. e.Handled keeps the grid from
             ' deleting the row.
             If newDictPreviewFixeDiensteColumn.Exists(cDienst) Or newDictSpecialDienste.Exists(cDienst) Then
@@ -396,8 +396,8 @@ Partial Public Class FormDienstplanVELLATEC
 
     Private Sub DGVSetupMADeleteKey(sender As Object, e As KeyEventArgs) Handles DGVSetupMA.KeyDown
         If e.KeyCode = Keys.Delete Then
-            Dim dummy = DGVSetupMA.CurrentCell.RowIndex, _
-                cMeinName = DGVSetupMA(DGVColSetUpName.Index, dummy).Value
+            Dim iRow = DGVSetupMA.CurrentCell.RowIndex, _
+                cMeinName = DGVSetupMA(DGVColSetUpName.Index, iRow).Value
 
             ' alles was in den maDicts ist muß auch removed werden!
             On Error Resume Next

@@ -416,7 +416,7 @@ Partial Public Class FormDienstplanVELLATEC
     ''' names are collected and reported together in one message.
     ''' </summary>
     Private Sub ReadDiensteFile(ReadFromIniFile As String)
-        Dim TextText As String = ""
+        Dim UnknownNames As String = ""
         Dim Values
 
         Dim fileText As String
@@ -441,16 +441,16 @@ Partial Public Class FormDienstplanVELLATEC
                     Else
                         ' The "- " prefix check keeps each unknown name once in the list, however
                         ' many lines carry it.
-                        If Not TextText.Contains("- " + Values(0) + vbNewLine) Then TextText += "- " + Values(0) + vbNewLine
+                        If Not UnknownNames.Contains("- " + Values(0) + vbNewLine) Then UnknownNames += "- " + Values(0) + vbNewLine
                     End If
                 End If
             End If
         Next
-        If Len(TextText) > 0 Then
+        If Len(UnknownNames) > 0 Then
             MsgBox("Achtung:" & vbNewLine & vbNewLine &
                    "in den Settings gibt es nicht exestierende MPA :" & vbNewLine &
                    "Die Settings für diese MPA(s) werden NICHT gelesen!" & vbNewLine & vbNewLine &
-                   TextText, vbCritical
+                   UnknownNames, vbCritical
                    )
         End If
 
