@@ -4,10 +4,6 @@ Option Infer On
 Partial Public Class FormDienstplanVELLATEC
     Inherits System.Windows.Forms.Form
 
-#Region "Globale Variablen"
-
-#End Region
-
 #Region "Ereignisse"
 
     Private Sub ButtonAddDienst_Click(sender As Object, e As EventArgs) Handles ButtonAddDienst.Click

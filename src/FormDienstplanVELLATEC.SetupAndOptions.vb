@@ -253,7 +253,3 @@ Partial Public Class FormDienstplanVELLATEC
     End Sub
 
 End Class
-
-#Region "Hier wurde Code für diese Form (FormDienstplanSetup) ausgelagert"
-
-#End Region

@@ -511,12 +511,4 @@ Partial Public Class FormDienstplanVELLATEC
         Next
     End Sub
 
-#Region "Designer-Vars"
-
-
-
-
-
-
-#End Region
 End Class
