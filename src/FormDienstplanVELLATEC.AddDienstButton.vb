@@ -59,7 +59,7 @@ Partial Public Class FormDienstplanVELLATEC
                     DGVZuSchreibendeDienste.Rows.Add(New Object() {MA, DatumString, Dienst, Start, Ende, EndDatumString, Dienst})
                     ' The new row is taken to be the one at Rows.Count - 2, which matches the
                     ' scans above that leave out the last grid row.
-                    SetDGVRowColor(CStr(Dienst), DGVZuSchreibendeDienste, True, 0, DGVZuSchreibendeDienste.Rows.Count - 2)
+                    SetDGVRowColor(Dienst, DGVZuSchreibendeDienste, True, 0, DGVZuSchreibendeDienste.Rows.Count - 2)
                 End If
 
                 'und am Vorschau "Markieren"
